@@ -1,0 +1,103 @@
+Imports VB.net.MainForm
+
+
+Public Class FormSettings
+
+    Private Declare Function OptionSetOnlyMainPortCanSend Lib "vspdpro.dll" _
+          (ByVal value As Boolean) As Boolean
+
+    Private Declare Function OptionSetIgnoreErrors Lib "vspdpro.dll" _
+          (ByVal value As Boolean) As Boolean
+
+    Private Declare Function OptionSetAutoOpenPort Lib "vspdpro.dll" _
+           (ByVal value As Boolean) As Boolean
+
+    Private Declare Function OptionSetBaudrateEmulation Lib "vspdpro.dll" _
+           (ByVal value As Boolean) As Boolean
+
+    Private Declare Function OptionSetPortToPrint Lib "vspdpro.dll" _
+           (ByVal value As Boolean) As Boolean
+
+
+    Private Declare Function OptionGetIfSendToMainSet Lib "vspdpro.dll" _
+             (ByRef value As Boolean) As Boolean
+
+    Private Declare Function OptionGetIgnoreErrorsOnPortCreation Lib "vspdpro.dll" _
+            (ByRef value As Boolean) As Boolean
+
+    Private Declare Function OptionGetPortsAutoOpen Lib "vspdpro.dll" _
+          (ByRef value As Boolean) As Boolean
+
+    Private Declare Function OptionGetBaudrateEmulation Lib "vspdpro.dll" _
+            (ByRef value As Boolean) As Boolean
+
+    Private Declare Function OptionGetPortToPrint Lib "vspdpro.dll" _
+            (ByRef value As Boolean) As Boolean
+
+    Private Declare Function BundleUpdateSettings Lib "vspdpro.dll" () As Boolean
+    Private Declare Function SSGetLastError Lib "vspdpro.dll" () As Long
+
+    ''' <summary>
+    ''' Printer option as read at load. Ok compares against it to decide whether to write the option
+    ''' and show the spooler notice.
+    ''' </summary>
+    Private Pval As Boolean
+
+    Private Sub FormSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' One variable serves all four reads, so each checkbox takes whatever the preceding call
+        ' left in it.
+        Dim Target As Boolean
+
+        OptionGetPortToPrint(Target)
+        chkPrint.Checked = Target
+        Pval = Target
+
+        OptionGetIgnoreErrorsOnPortCreation(Target)
+        chkIgnore.Checked = Target
+
+        OptionGetPortsAutoOpen(Target)
+        chkAutoOpen.Checked = Target
+
+        OptionGetBaudrateEmulation(Target)
+        chkEmulation.Checked = Target
+    End Sub
+
+
+    Private Sub Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel.Click
+        Close()
+    End Sub
+
+    Private Sub Ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ok.Click
+
+
+        Dim result As Boolean
+
+
+        ' CheckState converts to the Boolean parameter: Unchecked (0) gives False, and any other
+        ' state gives True.
+        OptionSetIgnoreErrors(chkIgnore.CheckState)
+        OptionSetAutoOpenPort(chkAutoOpen.CheckState)
+        OptionSetBaudrateEmulation(chkEmulation.CheckState)
+
+        If chkPrint.CheckState <> pval Then
+            ' The notice appears only when printer access was off when the form loaded.
+            If pval = False Then
+                MsgBox("Since now on all virtual and shared ports you create will be available to printers, however, you need to restart 'Print Spooler' service to activate this feature, or reboot your PC.")
+            End If
+            OptionSetPortToPrint(chkPrint.CheckState)
+        End If
+
+        ' Runs once, after every option is written. On False the error goes to MainForm.ShowError,
+        ' and the form still closes.
+        result = BundleUpdateSettings()
+
+        If Not result Then
+            MainForm.ShowError("UpdateSettings")
+        End If
+
+
+
+        Close()
+
+    End Sub
+End Class
