@@ -12,31 +12,6 @@ Public Class FormRealPortSettings
     Dim gPortName As String
     Dim gSide As MainForm.portSide
 
-    Private Declare Function SSGetLastError Lib "vspdpro.dll" () As Long
-    ''' <summary>
-    ''' String arguments are passed as Object, so they are marshaled as VARIANTs, not as plain
-    ''' strings.
-    ''' </summary>
-    Private Declare Function BundleGetMainPortForSide Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function GetPortsNamesByBundleAndSide Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortNames As Object) As Boolean
-    Private Declare Function AddBundle Lib "vspdpro.dll" (ByRef BundleName As Object) As Boolean
-    Private Declare Function DeleteBundle Lib "vspdpro.dll" (ByRef BundleName As Object) As Boolean
-    Private Declare Function GetBundleState Lib "vspdpro.dll" (ByRef BundleName As Object) As Boolean
-    Private Declare Function GetBundlesNames Lib "vspdpro.dll" (ByRef BundleNames As Object) As Boolean
-    Private Declare Function BundleAddPort Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object, ByVal portType As Object) As Boolean
-    Private Declare Function BundleDeletePort Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function BundleGetPortState Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function BundleSetMainPortForSide Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function BundleGetPortType Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object, ByRef typeOfPort As Object) As Boolean
-    Private Declare Function GetRealPortsList Lib "vspdpro.dll" (ByRef PortNames As Object) As Boolean
-    Private Declare Function BundleSetDynamicParametersForRealPort Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function SharedPortSetPermissionsForApp Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object, ByRef AppPath As Object, ByVal Premission As Object) As Boolean
-    Private Declare Function SharedSetDefaultPermissions Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef AppPath As Object) As Boolean
-    Private Declare Function SharedDelAllPermissions Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function BundleGetRealPortParameters Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object, ByRef baudrate As Integer, ByRef parity As Integer, ByRef databits As Integer, ByRef stopbits As Integer, ByRef flow As Integer) As Boolean
-    Private Declare Function BundleSetRealPortParameters Lib "vspdpro.dll" (ByRef BundleName As Object, ByVal side As Integer, ByRef PortName As Object, ByVal baudrate As Integer, ByVal parity As Integer, ByVal databits As Integer, ByVal stopbits As Integer, ByVal flow As Integer) As Boolean
-
-
     Private Sub FormRealPortSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim br As Integer
         Dim pr As Integer

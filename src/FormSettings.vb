@@ -3,40 +3,6 @@ Imports VB.net.MainForm
 
 Public Class FormSettings
 
-    Private Declare Function OptionSetOnlyMainPortCanSend Lib "vspdpro.dll" _
-          (ByVal value As Boolean) As Boolean
-
-    Private Declare Function OptionSetIgnoreErrors Lib "vspdpro.dll" _
-          (ByVal value As Boolean) As Boolean
-
-    Private Declare Function OptionSetAutoOpenPort Lib "vspdpro.dll" _
-           (ByVal value As Boolean) As Boolean
-
-    Private Declare Function OptionSetBaudrateEmulation Lib "vspdpro.dll" _
-           (ByVal value As Boolean) As Boolean
-
-    Private Declare Function OptionSetPortToPrint Lib "vspdpro.dll" _
-           (ByVal value As Boolean) As Boolean
-
-
-    Private Declare Function OptionGetIfSendToMainSet Lib "vspdpro.dll" _
-             (ByRef value As Boolean) As Boolean
-
-    Private Declare Function OptionGetIgnoreErrorsOnPortCreation Lib "vspdpro.dll" _
-            (ByRef value As Boolean) As Boolean
-
-    Private Declare Function OptionGetPortsAutoOpen Lib "vspdpro.dll" _
-          (ByRef value As Boolean) As Boolean
-
-    Private Declare Function OptionGetBaudrateEmulation Lib "vspdpro.dll" _
-            (ByRef value As Boolean) As Boolean
-
-    Private Declare Function OptionGetPortToPrint Lib "vspdpro.dll" _
-            (ByRef value As Boolean) As Boolean
-
-    Private Declare Function BundleUpdateSettings Lib "vspdpro.dll" () As Boolean
-    Private Declare Function SSGetLastError Lib "vspdpro.dll" () As Long
-
     ''' <summary>
     ''' Printer option as read at load. Ok compares against it to decide whether to write the option
     ''' and show the spooler notice.

@@ -14,36 +14,6 @@ Public Class FormSharedPortSetting
     Private gSide As MainForm.portSide
     Private gPort As String
 
-    Private Declare Function SSGetLastError Lib "vspdpro.dll" () As Long
-    Private Declare Function BundleGetMainPortForSide Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName) As Boolean
-    Private Declare Function GetPortsNamesByBundleAndSide Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortNames) As Boolean
-
-    Private Declare Function AddBundle Lib "vspdpro.dll" (ByRef BundleName) As Boolean
-    Private Declare Function DeleteBundle Lib "vspdpro.dll" (ByRef BundleName) As Boolean
-    Private Declare Function GetBundleState Lib "vspdpro.dll" (ByRef BundleName) As Boolean
-    Private Declare Function GetBundlesNames Lib "vspdpro.dll" (ByRef BundleNames) As Boolean
-
-    Private Declare Function BundleAddPort Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName, ByVal portType) As Boolean
-    Private Declare Function BundleDeletePort Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName) As Boolean
-    Private Declare Function BundleGetPortState Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName) As Boolean
-    Private Declare Function BundleSetMainPortForSide Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName) As Boolean
-
-    Private Declare Function BundleGetPortType Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName, ByRef typeOfPort) As Boolean
-
-    Private Declare Function GetRealPortsList Lib "vspdpro.dll" (ByRef PortNames) As Boolean
-    Private Declare Function BundleSetRealPortParameters Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName, ByVal baudrate, ByVal parity, ByVal databits, ByVal stopbits, ByRef flow) As Boolean
-
-    Private Declare Function BundleSetDynamicParametersForRealPort Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName) As Boolean
-
-    ''' <summary>
-    ''' Returns application paths and permission codes as two arrays through the ByRef Object
-    ''' arguments, matched by index.
-    ''' </summary>
-    Private Declare Function SharedPortGetAppPermissions Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName, ByRef AppPath, ByRef Premission) As Boolean
-    Private Declare Function SharedPortSetPermissionsForApp Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName, ByRef AppPath, ByVal Premission) As Boolean
-    Private Declare Function SharedSetDefaultPermissions Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef AppPath) As Boolean
-    Private Declare Function SharedDelAllPermissions Lib "vspdpro.dll" (ByRef BundleName, ByVal side As Integer, ByRef PortName) As Boolean
-
     Private Sub Browse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Browse.Click
         OpenFileDialog1.ShowDialog()
         path.Text = OpenFileDialog1.FileName

@@ -8,7 +8,6 @@ Public Class FormSharedPorts
     ''' selection changes.
     ''' </summary>
     Private gPortName As String
-    Private Declare Function SharedGetPortApplications Lib "vspdpro.dll" (ByRef PortName As Object, ByRef applications As Object) As Boolean
 
     Private Sub FormSharedPorts_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 

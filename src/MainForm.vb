@@ -24,38 +24,6 @@ Public Class MainForm
         portControl = 4
     End Enum
 
-    ''' <summary>
-    ''' Each string or array argument is passed ByRef As Object so the DLL can read or fill it.
-    ''' Callers give output variables a starting value such as "" or 0 before the call.
-    ''' </summary>
-    Private Declare Function ConnectToLocalService Lib "vspdpro.dll" () As Boolean
-    Private Declare Function ConnectToRemoteService Lib "vspdpro.dll" (ByRef host As Object, ByRef login As Object, ByRef password As Object) As Boolean
-    Private Declare Function DisconnectFromService Lib "vspdpro.dll" () As Boolean
-    Private Declare Function SSGetLastError Lib "vspdpro.dll" () As Integer
-
-
-    Private Declare Function BundleGetMainPortForSide Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function GetPortsNamesByBundleAndSide Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortNames As Object) As Boolean
-    Private Declare Function AddBundle Lib "vspdpro.dll" (ByRef BundleName As Object) As Boolean
-    Private Declare Function DeleteBundle Lib "vspdpro.dll" (ByRef BundleName As Object) As Boolean
-    Private Declare Function GetBundleState Lib "vspdpro.dll" (ByRef BundleName As Object) As Boolean
-    Private Declare Function GetBundlesNames Lib "vspdpro.dll" (ByRef BundleNames As Object) As Boolean
-
-    Private Declare Function BundleAddPort Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object, portType As Object) As Boolean
-    Private Declare Function BundleDeletePort Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function BundleGetPortState Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function BundleSetMainPortForSide Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object) As Boolean
-    Private Declare Function BundleGetPortType Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object, ByRef typeOfPort As Object) As Boolean
-
-    Private Declare Function GetRealPortsList Lib "vspdpro.dll" (ByRef PortNames As Object) As Boolean
-    Private Declare Function BundleSetRealPortParameters Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object, baudrate As Object, parity As Object, databits As Object, _
-    stopbits As Object, ByRef flow As Object) As Boolean
-    Private Declare Function BundleSetDynamicParametersForRealPort Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object) As Boolean
-
-    Private Declare Function SharedPortSetPermissionsForApp Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object, ByRef AppPath As Object, Premission As Object) As Boolean
-    Private Declare Function SharedSetDefaultPermissions Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef AppPath As Object) As Boolean
-    Private Declare Function SharedDelAllPermissions Lib "vspdpro.dll" (ByRef BundleName As Object, side As Integer, ByRef PortName As Object) As Boolean
-
     Dim err As Long
 
     ''' <summary>

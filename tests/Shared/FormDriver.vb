@@ -1,0 +1,65 @@
+' Test helper: answers the modal dialogs that the code under test opens with ShowDialog.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Module FormDriver
+
+    ''' <summary>
+    ''' Clicks the button and runs act on the dialog of type T that it opens, from a timer inside the
+    ''' dialog's own loop. A failure in act closes the dialog and is thrown here.
+    ''' </summary>
+    Public Sub ClickAndAnswer(Of T As Form)(ByVal button As Button, ByVal act As Action(Of T))
+        Dim failure As Exception = Nothing
+        Dim answered As Boolean = False
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If TypeOf f Is T AndAlso f.Visible Then
+                        timer.Stop()
+                        answered = True
+                        Try
+                            act(DirectCast(f, T))
+                        Catch ex As Exception
+                            failure = ex
+                            f.Close()
+                        End Try
+                        Return
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        button.PerformClick()
+        timer.Stop()
+        If failure IsNot Nothing Then Throw New Exception("answering " & GetType(T).Name & " failed", failure)
+        If Not answered Then Throw New Exception(button.Text & " opened no " & GetType(T).Name)
+    End Sub
+
+    ''' <summary>Closes the next message box, after keeping its text in the returned list.</summary>
+    Public Function AnswerMessageBox() As List(Of String)
+        Dim texts As New List(Of String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                        timer.Stop()
+                        texts.Add(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                        f.Close()
+                        Return
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Return texts
+    End Function
+
+    ''' <summary>Lets the UI thread handle what is pending.</summary>
+    Public Sub Pump(Optional ByVal milliseconds As Integer = 100)
+        Dim until As Date = Now.AddMilliseconds(milliseconds)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < until
+    End Sub
+
+End Module
