@@ -15,6 +15,7 @@ Partial Class MainForm
     End Sub
 
     'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -160,5 +161,9 @@ Partial Class MainForm
     Friend WithEvents DeleteAll As System.Windows.Forms.Button
     Friend WithEvents Refresh As System.Windows.Forms.Button
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents Add As System.Windows.Forms.Button
+    Friend WithEvents Edit As System.Windows.Forms.Button
+    Friend WithEvents log As System.Windows.Forms.ListBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
 
 End Class

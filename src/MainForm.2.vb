@@ -59,52 +59,6 @@ Public Class MainForm
     Private bRet As Boolean
 
     ''' <summary>
-    ''' Object parameters marshal as VARIANT, and ByRef lets the service write back strings, numbers
-    ''' or arrays into the caller's variable.
-    ''' </summary>
-    <DllImport("sec.dll", EntryPoint:="sec_GetLastError", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_GetLastError() As Int32
-    End Function
-    <DllImport("sec.dll", EntryPoint:="sec_ConnectService", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_ConnectService(ByRef host As Object) As Boolean
-    End Function
-    <DllImport("sec.dll", EntryPoint:="sec_DisconnectService", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_DisconnectService() As Boolean
-    End Function
-
-    <DllImport("sec.dll", EntryPoint:="sec_GetConnectionsList", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_GetConnectionsList(ByRef ids As Object) As Boolean
-    End Function
-    <DllImport("sec.dll", EntryPoint:="sec_CreateConnection", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_CreateConnection(ByVal connectionType As Integer, ByRef id As Int32) As Boolean
-    End Function
-    <DllImport("sec.dll", EntryPoint:="sec_DeleteAllConnections", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_DeleteAllConnections() As Boolean
-    End Function
-    <DllImport("sec.dll", EntryPoint:="sec_DeleteConnection", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_DeleteConnection(ByVal id As Int32) As Boolean
-    End Function
-    <DllImport("sec.dll", EntryPoint:="sec_AddConnectionService", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_AddConnectionService(ByVal id As Int32) As Boolean
-    End Function
-    <DllImport("sec.dll", EntryPoint:="sec_UpdateConnectionStatus", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_UpdateConnectionStatus(ByVal id As Int32) As Boolean
-    End Function
-
-
-    <DllImport("sec.dll", EntryPoint:="sec_SetParam", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_SetParam(ByVal id As Int32, ByRef tag As Object, ByRef value As Object) As Boolean
-    End Function
-
-    <DllImport("sec.dll", EntryPoint:="sec_GetParam", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_GetParam(ByVal id As Int32, ByRef tag As Object, ByRef value As Object) As Boolean
-    End Function
-
-    <DllImport("sec.dll", EntryPoint:="sec_ApplyConnection", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Private Shared Function sec_ApplyConnection(ByVal id As Int32) As Boolean
-    End Function
-
-    ''' <summary>
     ''' Logs one line such as "sec_DeleteConnection failed with error - 5", using the code read
     ''' right after the failed call.
     ''' </summary>
