@@ -3,12 +3,10 @@
 set -uo pipefail
 cd "$(dirname "$0")"
 dotnet build All.slnx -nologo -v q -clp:ErrorsOnly || exit 1
-packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
-runner="$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 export MONO_IOMAP=all
 status=0 passed=0 failed=0
 for dll in tests/*/bin/Debug/*.Tests.dll; do
-    out=$(xvfb-run -a mono "$runner" "$dll" 2>&1) || status=1
+    out=$(xvfb-run -a mono "$(dirname "$dll")/xunit.console.exe" "$dll" -noshadow 2>&1) || status=1
     echo "$out"
     summary=$(echo "$out" | grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*' | tail -1)
     [ -n "$summary" ] || { status=1; continue; }

@@ -7,14 +7,14 @@ Public Module FormDriver
     ''' Clicks the button and runs act on the dialog of type T that it opens, from a timer inside the
     ''' dialog's own loop. A failure in act closes the dialog and is thrown here.
     ''' </summary>
-    Public Sub ClickAndAnswer(Of T As Form)(ByVal button As Button, ByVal act As Action(Of T))
+    Public Sub ClickAndAnswer(Of T As Form)(ByVal button As Button, ByVal act As Action(Of T), Optional ByVal which As Func(Of T, Boolean) = Nothing)
         Dim failure As Exception = Nothing
         Dim answered As Boolean = False
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
-                    If TypeOf f Is T AndAlso f.Visible Then
+                    If TypeOf f Is T AndAlso f.Visible AndAlso (which Is Nothing OrElse which(DirectCast(f, T))) Then
                         timer.Stop()
                         answered = True
                         Try
@@ -52,6 +52,18 @@ Public Module FormDriver
         timer.Start()
         Return texts
     End Function
+
+    ''' <summary>Clicks the button and picks the given files (full paths) in the file dialog that it opens.</summary>
+    Public Sub ClickAndChooseFiles(ByVal button As Button, ByVal ParamArray files() As String)
+        Const Hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        ClickAndAnswer(Of Form)(button,
+            Sub(f)
+                Dim dialog As Object = f.GetType().GetField("owner", Hidden).GetValue(f)
+                Dim fields As Type = GetType(FileDialog)
+                CType(fields.GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = String.Join(" ", files.Select(Function(n) """" & n & """"))
+                CType(fields.GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
+            End Sub, Function(f) f.GetType().Name = "DialogForm")
+    End Sub
 
     ''' <summary>Lets the UI thread handle what is pending.</summary>
     Public Sub Pump(Optional ByVal milliseconds As Integer = 100)

@@ -1,0 +1,100 @@
+' The batch converter's jobs, driven through FrmMain with the converter stand-in beside the program.
+Imports System.IO
+Imports Office2Flash_VB.NET_Demo
+
+Public Class BatchConverterTests
+    Implements IDisposable
+
+    Private ReadOnly form As New FrmMain
+    Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "batch-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(folder)
+        form.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        form.Close()
+        Directory.Delete(folder, True)
+    End Sub
+
+    Private Function Find(Of T As Control)(ByVal name As String) As T
+        Return DirectCast(form.Controls.Find(name, True)(0), T)
+    End Function
+
+    Private Function AddDocuments(ParamArray names() As String) As String()
+        Dim files() As String = names.Select(Function(n) Path.Combine(folder, n)).ToArray()
+        For Each f As String In files
+            File.WriteAllText(f, "text of " & f)
+        Next
+        ClickAndChooseFiles(form.btnAdd, files)
+        Return files
+    End Function
+
+    Private Sub ConvertAndWait()
+        form.btnConvert2Flash.PerformClick()
+        Dim until As Date = Now.AddSeconds(20)
+        Do While Not form.tbLog.Text.Contains("Done") AndAlso Now < until
+            Pump()
+        Loop
+    End Sub
+
+    Private Function Outputs() As String
+        Return String.Join(",", Directory.GetFiles(Path.Combine(folder, "out")).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
+    End Function
+
+    <Fact>
+    Public Sub StartProposesTheOutputFolderBesideTheProgram()
+        Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "output"), Find(Of TextBox)("tbOutputFolder").Text)
+    End Sub
+
+    <Fact>
+    Public Sub AddListsTheDocumentsAndTheClearButtonsEmptyListAndLog()
+        AddDocuments("a.doc", "b.txt")
+        Assert.Equal(2, form.lbPPT.Items.Count)
+        Assert.True(form.btnConvert2Flash.Enabled)
+        form.tbLog.Text = "old"
+        form.btnClearLog.PerformClick()
+        form.btnClearList.PerformClick()
+        Assert.Equal(0, form.lbPPT.Items.Count)
+        Assert.False(form.btnConvert2Flash.Enabled)
+        Assert.Equal("", form.tbLog.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ConvertWritesAMovieAndAPagePerDocumentIntoTheOutputFolder()
+        AddDocuments("a.doc", "b.txt")
+        Find(Of CheckBox)("chkOutputFolder").Checked = True
+        Find(Of TextBox)("tbOutputFolder").Text = Path.Combine(folder, "out")
+        ConvertAndWait()
+        Assert.Contains("Written '" & Path.Combine(folder, "out", "a.swf") & "'", form.tbLog.Text)
+        Assert.Equal("a.html,a.swf,b.html,b.swf", Outputs())
+    End Sub
+
+    <Fact>
+    Public Sub SingleFlashOnlyWithDeleteWritesOneMovieAndRemovesTheInputs()
+        Dim inputs() As String = AddDocuments("a.doc", "b.txt")
+        Find(Of CheckBox)("chkOutputFolder").Checked = True
+        Find(Of TextBox)("tbOutputFolder").Text = Path.Combine(folder, "out")
+        Find(Of CheckBox)("chkSingle").Checked = True
+        Find(Of CheckBox)("chkFlashOnly").Checked = True
+        Find(Of CheckBox)("chkDelOrigin").Checked = True
+        ConvertAndWait()
+        Assert.Equal("a.swf", Outputs())
+        Assert.False(inputs.Any(AddressOf File.Exists))
+    End Sub
+
+    <Fact>
+    Public Sub AMissingConverterIsLoggedAsAnError()
+        Dim converter As String = Path.Combine(Application.StartupPath, "Office2Flash.exe")
+        File.Move(converter, converter & ".away")
+        Try
+            AddDocuments("a.doc")
+            form.btnConvert2Flash.PerformClick()
+        Finally
+            File.Move(converter & ".away", converter)
+        End Try
+        Assert.StartsWith("ERROR: ", form.tbLog.Text)
+    End Sub
+
+End Class
