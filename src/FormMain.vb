@@ -45,11 +45,6 @@ Partial Public Class FormMain
         ofd.Filter = "MS Office files |*.doc;*.docx;*.ppt;*.pptx;*.xls;*.xlsx;*.vsd;*.pub;*.xps"
 
         If ofd.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-            _outputDir = Path.GetDirectoryName(ofd.FileName)
-            ' The default output sits next to the source, for example C:\docs\report.pptx gives
-            ' C:\docs\report.xap.
-            _outputXapPath = Path.Combine(_outputDir, Path.GetFileNameWithoutExtension(ofd.FileName) & ".xap")
-
             _officeConverter.OpenDocument(ofd.FileName)
 
             ' The converter reports failure through ErrorReturned and ErrorMessage rather than by
@@ -62,6 +57,11 @@ Partial Public Class FormMain
 
                 Return
             End If
+
+            _outputDir = Path.GetDirectoryName(ofd.FileName)
+            ' The default output sits next to the source, for example C:\docs\report.pptx gives
+            ' C:\docs\report.xap.
+            _outputXapPath = Path.Combine(_outputDir, Path.GetFileNameWithoutExtension(ofd.FileName) & ".xap")
 
             tbSource.Text = _officeConverter.Document.Path
 

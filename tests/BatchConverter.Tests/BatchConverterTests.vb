@@ -18,10 +18,6 @@ Public Class BatchConverterTests
         Directory.Delete(folder, True)
     End Sub
 
-    Private Function Find(Of T As Control)(ByVal name As String) As T
-        Return DirectCast(form.Controls.Find(name, True)(0), T)
-    End Function
-
     Private Function AddDocuments(ParamArray names() As String) As String()
         Dim files() As String = names.Select(Function(n) Path.Combine(folder, n)).ToArray()
         For Each f As String In files
@@ -45,7 +41,7 @@ Public Class BatchConverterTests
 
     <Fact>
     Public Sub StartProposesTheOutputFolderBesideTheProgram()
-        Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "output"), Find(Of TextBox)("tbOutputFolder").Text)
+        Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "output"), Part(Of TextBox)(form, "tbOutputFolder").Text)
     End Sub
 
     <Fact>
@@ -64,8 +60,8 @@ Public Class BatchConverterTests
     <Fact>
     Public Sub ConvertWritesAMovieAndAPagePerDocumentIntoTheOutputFolder()
         AddDocuments("a.doc", "b.txt")
-        Find(Of CheckBox)("chkOutputFolder").Checked = True
-        Find(Of TextBox)("tbOutputFolder").Text = Path.Combine(folder, "out")
+        Part(Of CheckBox)(form, "chkOutputFolder").Checked = True
+        Part(Of TextBox)(form, "tbOutputFolder").Text = Path.Combine(folder, "out")
         ConvertAndWait()
         Assert.Contains("Written '" & Path.Combine(folder, "out", "a.swf") & "'", form.tbLog.Text)
         Assert.Equal("a.html,a.swf,b.html,b.swf", Outputs())
@@ -74,11 +70,11 @@ Public Class BatchConverterTests
     <Fact>
     Public Sub SingleFlashOnlyWithDeleteWritesOneMovieAndRemovesTheInputs()
         Dim inputs() As String = AddDocuments("a.doc", "b.txt")
-        Find(Of CheckBox)("chkOutputFolder").Checked = True
-        Find(Of TextBox)("tbOutputFolder").Text = Path.Combine(folder, "out")
-        Find(Of CheckBox)("chkSingle").Checked = True
-        Find(Of CheckBox)("chkFlashOnly").Checked = True
-        Find(Of CheckBox)("chkDelOrigin").Checked = True
+        Part(Of CheckBox)(form, "chkOutputFolder").Checked = True
+        Part(Of TextBox)(form, "tbOutputFolder").Text = Path.Combine(folder, "out")
+        Part(Of CheckBox)(form, "chkSingle").Checked = True
+        Part(Of CheckBox)(form, "chkFlashOnly").Checked = True
+        Part(Of CheckBox)(form, "chkDelOrigin").Checked = True
         ConvertAndWait()
         Assert.Equal("a.swf", Outputs())
         Assert.False(inputs.Any(AddressOf File.Exists))

@@ -34,10 +34,14 @@ Public Module FormDriver
         If Not answered Then Throw New Exception(button.Text & " opened no " & GetType(T).Name)
     End Sub
 
-    ''' <summary>Closes the next message box, after keeping its text in the returned list.</summary>
+    Private messageBoxTimer As Timer
+
+    ''' <summary>Closes the next message box (a later call takes over from an earlier one), after keeping its text in the returned list.</summary>
     Public Function AnswerMessageBox() As List(Of String)
         Dim texts As New List(Of String)
+        If messageBoxTimer IsNot Nothing Then messageBoxTimer.Stop()
         Dim timer As New Timer With {.Interval = 50}
+        messageBoxTimer = timer
         AddHandler timer.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
@@ -56,14 +60,23 @@ Public Module FormDriver
     ''' <summary>Clicks the button and picks the given files (full paths) in the file dialog that it opens.</summary>
     Public Sub ClickAndChooseFiles(ByVal button As Button, ByVal ParamArray files() As String)
         Const Hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        ' Mono's file dialog starts on the desktop folder and refuses every name while that folder is missing.
+        IO.Directory.CreateDirectory(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Desktop"))
         ClickAndAnswer(Of Form)(button,
             Sub(f)
                 Dim dialog As Object = f.GetType().GetField("owner", Hidden).GetValue(f)
                 Dim fields As Type = GetType(FileDialog)
-                CType(fields.GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = String.Join(" ", files.Select(Function(n) """" & n & """"))
+                CType(fields.GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = If(files.Length = 1, files(0), String.Join(" ", files.Select(Function(n) """" & n & """")))
                 CType(fields.GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
             End Sub, Function(f) f.GetType().Name = "DialogForm")
     End Sub
+
+    ''' <summary>A private part of a form, such as a control that the designer declared Private.</summary>
+    Public Function Part(Of T)(ByVal owner As Object, ByVal name As String) As T
+        Const Hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim member As Reflection.PropertyInfo = owner.GetType().GetProperty(name, Hidden)
+        Return DirectCast(If(member IsNot Nothing, member.GetValue(owner), owner.GetType().GetField(name, Hidden).GetValue(owner)), T)
+    End Function
 
     ''' <summary>Lets the UI thread handle what is pending.</summary>
     Public Sub Pump(Optional ByVal milliseconds As Integer = 100)
