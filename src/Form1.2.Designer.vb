@@ -14,6 +14,7 @@ Partial Class Form1
 	End Sub
 
 	'Windows 窗体设计器所必需的
+	Private components As System.ComponentModel.IContainer
 
 	'Windows 窗体设计器要求以下过程
 	'可以使用 Windows 窗体设计器修改它。
