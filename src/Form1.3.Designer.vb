@@ -6,6 +6,16 @@ Partial Class Form1
     Friend WithEvents AxVSPort1 As AxVSPortLib.AxVSPortAx
     Friend WithEvents ListBox1 As System.Windows.Forms.ListBox
     Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
 
 #Region " Windows Form Designer generated code "
 

@@ -54,13 +54,11 @@ Public Class Form1
         ' VB gives the upper bound here, so the array holds e.count + 1 bytes. For example, a
         ' count of 4 gives indices 0 to 4.
         Dim data(e.count) As Byte
-        Dim l As Integer
         Dim readResult As Long
-        ' data(0) is passed as the start of the buffer, with e.count as the number of bytes to
-        ' read.
-        readResult = AxVSPort1.Read(data(0), e.count)
-        ListBox1.Items.Add(TimeOfDay & " - " & l - 1 & " - byte(s) read")
-        ListBox1.Items.Add(TimeOfDay & " - " & data)
+        ' The buffer is passed whole, with e.count as the number of bytes to read.
+        readResult = AxVSPort1.Read(data, e.count)
+        ListBox1.Items.Add(TimeOfDay & " - " & readResult & " - byte(s) read")
+        ListBox1.Items.Add(TimeOfDay & " - " & System.Text.Encoding.Default.GetString(data, 0, CInt(readResult)))
     End Sub
 
     Private Sub AxVSPort1_OnBaudRate(ByVal sender As Object, ByVal e As AxVSPortLib._IVSPortAxEvents_OnBaudRateEvent) Handles AxVSPort1.OnBaudRate

@@ -49,6 +49,8 @@ Public Class PosixTerminal
     End Function
     <DllImport("libc", EntryPoint:="cfgetospeed")> Private Shared Function c_cfgetospeed(ByVal termios() As Byte) As UInteger
     End Function
+    <DllImport("libc", EntryPoint:="symlink", SetLastError:=True)> Private Shared Function c_symlink(ByVal target As String, ByVal link As String) As Integer
+    End Function
     <DllImport("libc", EntryPoint:="posix_openpt", SetLastError:=True)> Private Shared Function c_posix_openpt(ByVal flags As Integer) As Integer
     End Function
     <DllImport("libc", EntryPoint:="grantpt")> Private Shared Function c_grantpt(ByVal fd As Integer) As Integer
@@ -87,6 +89,11 @@ Public Class PosixTerminal
         c_cfmakeraw(termios)
         c_tcsetattr(fd, 0, termios)
         Return master
+    End Function
+
+    ''' <summary>Makes a symbolic link, so a device can be opened under another name.</summary>
+    Public Shared Function Link(ByVal target As String, ByVal linkPath As String) As Boolean
+        Return c_symlink(target, linkPath) = 0
     End Function
 
     Public ReadOnly Property BytesToRead As Integer
@@ -141,15 +148,15 @@ Public Class PosixTerminal
         c_tcsetattr(fd, 0, termios)
     End Sub
 
-    ''' <summary>The line as the device now has it: baud rate (0 when unknown), line control bits, flow control bits and special characters.</summary>
-    Public Function GetLine() As Tuple(Of Integer, UInteger, UInteger, String)
+    ''' <summary>The line as the device now has it: baud rate (0 when unknown), line control bits, flow control bits, special characters and the read timeouts (VTIME, VMIN).</summary>
+    Public Function GetLine() As Tuple(Of Integer, UInteger, UInteger, String, String)
         Dim termios(63) As Byte
         c_tcgetattr(fd, termios)
         Dim speed As UInteger = c_cfgetospeed(termios)
         Dim baud As Integer = Speeds.Where(Function(s) s.Value = speed).Select(Function(s) s.Key).FirstOrDefault()
         Dim cflag As UInteger = BitConverter.ToUInt32(termios, CflagOffset)
         Return Tuple.Create(baud, cflag And (CSIZE Or CSTOPB Or PARENB Or PARODD Or CMSPAR), (cflag And CRTSCTS) Or (BitConverter.ToUInt32(termios, IflagOffset) And (IXON Or IXOFF)),
-                            BitConverter.ToString(termios, CcOffset, CcCount))
+                            BitConverter.ToString(termios, CcOffset, 5) & BitConverter.ToString(termios, CcOffset + 7, CcCount - 7), BitConverter.ToString(termios, CcOffset + 5, 2))
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
