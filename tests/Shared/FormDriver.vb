@@ -8,6 +8,11 @@ Public Module FormDriver
     ''' dialog's own loop. A failure in act closes the dialog and is thrown here.
     ''' </summary>
     Public Sub ClickAndAnswer(Of T As Form)(ByVal button As Button, ByVal act As Action(Of T), Optional ByVal which As Func(Of T, Boolean) = Nothing)
+        Answer(AddressOf button.PerformClick, act, which, button.Text)
+    End Sub
+
+    ''' <summary>Runs trigger and acts on the dialog of type T that it opens, as ClickAndAnswer does.</summary>
+    Public Sub Answer(Of T As Form)(ByVal trigger As Action, ByVal act As Action(Of T), Optional ByVal which As Func(Of T, Boolean) = Nothing, Optional ByVal what As String = "the action")
         Dim failure As Exception = Nothing
         Dim answered As Boolean = False
         Dim timer As New Timer With {.Interval = 50}
@@ -28,10 +33,10 @@ Public Module FormDriver
                 Next
             End Sub
         timer.Start()
-        button.PerformClick()
+        trigger()
         timer.Stop()
         If failure IsNot Nothing Then Throw New Exception("answering " & GetType(T).Name & " failed", failure)
-        If Not answered Then Throw New Exception(button.Text & " opened no " & GetType(T).Name)
+        If Not answered Then Throw New Exception(what & " opened no " & GetType(T).Name)
     End Sub
 
     Private messageBoxTimer As Timer
