@@ -62,6 +62,14 @@ Public Class PosixTerminal
 
     Private fd As Integer
 
+    ''' <summary>The folder where serial device links stand: SERIAL_LINK_FOLDER, by default "serial-links" in the temporary folder.</summary>
+    Public Shared ReadOnly Property LinkFolder As String
+        Get
+            Dim folder As String = Environment.GetEnvironmentVariable("SERIAL_LINK_FOLDER")
+            Return If(String.IsNullOrEmpty(folder), IO.Path.Combine(IO.Path.GetTempPath(), "serial-links"), folder)
+        End Get
+    End Property
+
     Private Sub New(ByVal fd As Integer)
         Me.fd = fd
     End Sub

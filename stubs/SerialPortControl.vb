@@ -119,18 +119,10 @@ Namespace Global.AxSPortLib
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
 
-        ''' <summary>The folder whose links are listed as serial devices.</summary>
-        Public Shared ReadOnly Property LinkFolder As String
-            Get
-                Dim folder As String = Environment.GetEnvironmentVariable("SERIAL_LINK_FOLDER")
-                Return If(String.IsNullOrEmpty(folder), Path.Combine(Path.GetTempPath(), "serial-links"), folder)
-            End Get
-        End Property
-
         Private Shared Function DeviceNames() As List(Of String)
             Dim names As New List(Of String)(SerialPort.GetPortNames())
-            If Directory.Exists(LinkFolder) Then
-                names.AddRange(Directory.GetFileSystemEntries(LinkFolder).Where(AddressOf File.Exists).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
+            If Directory.Exists(PosixTerminal.LinkFolder) Then
+                names.AddRange(Directory.GetFileSystemEntries(PosixTerminal.LinkFolder).Where(AddressOf File.Exists).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
             End If
             Return names
         End Function
@@ -156,7 +148,7 @@ Namespace Global.AxSPortLib
         ''' <summary>Opens a device by its path, or a link of the link folder by its name.</summary>
         Public Function Open(ByVal name As String) As Boolean
             If IsOpened OrElse String.IsNullOrEmpty(name) Then Return False
-            Dim device As String = If(Path.IsPathRooted(name), name, Path.Combine(LinkFolder, name))
+            Dim device As String = If(Path.IsPathRooted(name), name, Path.Combine(PosixTerminal.LinkFolder, name))
             Try
                 port = New SerialPort(device)
                 ApplyLine()

@@ -96,20 +96,12 @@ Namespace Global.AxVSPortLib
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
 
-        ''' <summary>The folder in which the port's name stands for other programs to open.</summary>
-        Public Shared ReadOnly Property LinkFolder As String
-            Get
-                Dim folder As String = Environment.GetEnvironmentVariable("SERIAL_LINK_FOLDER")
-                Return If(String.IsNullOrEmpty(folder), Path.Combine(Path.GetTempPath(), "serial-links"), folder)
-            End Get
-        End Property
-
         ''' <summary>Creates the port; fails for a second port, a name that is not a plain file name, or a name already taken.</summary>
         Public Function CreatePort(ByVal name As String) As Boolean
             If master IsNot Nothing OrElse String.IsNullOrEmpty(name) OrElse name.IndexOfAny(Path.GetInvalidFileNameChars()) >= 0 OrElse name.StartsWith(".") Then Return False
-            Dim target As String = Path.Combine(LinkFolder, name)
+            Dim target As String = Path.Combine(PosixTerminal.LinkFolder, name)
             Try
-                Directory.CreateDirectory(LinkFolder)
+                Directory.CreateDirectory(PosixTerminal.LinkFolder)
                 If File.Exists(target) OrElse Directory.Exists(target) Then Return False
                 Dim slaveName As String = Nothing
                 master = PosixTerminal.CreatePseudoTerminal(slaveName)
