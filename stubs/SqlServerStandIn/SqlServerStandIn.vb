@@ -77,10 +77,6 @@ Public Class TdsServer
         acceptor.Start()
     End Sub
 
-    Public Sub [Stop]()
-        listener.Stop()
-    End Sub
-
     Private Sub AcceptClients()
         Try
             Do
