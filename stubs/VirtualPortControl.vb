@@ -67,6 +67,7 @@ Namespace Global.AxVSPortLib
 
         Private master As PosixTerminal
         Private linkPath As String
+        Private slavePath As String
         Private otherEndOpen As Boolean
         Private line As Tuple(Of Integer, UInteger, UInteger, String, String)
         Private strictBaudrate As Boolean
@@ -103,9 +104,8 @@ Namespace Global.AxVSPortLib
             Try
                 Directory.CreateDirectory(PosixTerminal.LinkFolder)
                 If File.Exists(target) OrElse Directory.Exists(target) Then Return False
-                Dim slaveName As String = Nothing
-                master = PosixTerminal.CreatePseudoTerminal(slaveName)
-                If Not PosixTerminal.Link(slaveName, target) Then
+                master = PosixTerminal.CreatePseudoTerminal(slavePath)
+                If Not PosixTerminal.Link(slavePath, target) Then
                     master.Dispose()
                     master = Nothing
                     Return False
@@ -130,9 +130,13 @@ Namespace Global.AxVSPortLib
             Return True
         End Function
 
-        ''' <summary>Drops what waits in both directions.</summary>
+        ''' <summary>Drops what waits in both directions, on this end and on the other program's end.</summary>
         Public Sub ResetBus()
-            If master IsNot Nothing Then master.Flush()
+            If master Is Nothing Then Return
+            master.Flush()
+            Using otherEnd As PosixTerminal = PosixTerminal.Open(slavePath)
+                otherEnd.Flush()
+            End Using
         End Sub
 
         ''' <summary>Kept only: a pseudo-terminal moves data at once, whatever its baud rate.</summary>

@@ -73,6 +73,7 @@ Public Class VirtualPortTests
     Public Sub ResetBusDropsWaitingDataClearLogEmptiesAndExitCloses()
         Dim otherEnd As PosixTerminal = CreateCom6()
         form.AxVSPort1.Write(CByte(65), 1)
+        Pump(100)
         form.Button2.PerformClick()
         Assert.Equal(0, otherEnd.Read(10).Length)
         form.TextBox2.Text = "typed"
