@@ -159,6 +159,10 @@ Public Class FormSharedPortSetting
         Dim ctrl As String
 
 
+        If ListView1.FocusedItem Is Nothing Then
+            Exit Sub
+        End If
+
         ' Loads the focused row back into the path box and checkboxes, so Set edits that entry.
         path.Text = ListView1.FocusedItem.Text
 

@@ -34,6 +34,7 @@ Partial Class AddForm
         '
         'LabelType
         '
+        Me.LabelType.AutoSize = True
         Me.LabelType.Location = New System.Drawing.Point(12, 15)
         Me.LabelType.Size = New System.Drawing.Size(100, 13)
         Me.LabelType.Text = "Connection type"
@@ -48,6 +49,7 @@ Partial Class AddForm
         '
         'LabelName
         '
+        Me.LabelName.AutoSize = True
         Me.LabelName.Location = New System.Drawing.Point(12, 42)
         Me.LabelName.Size = New System.Drawing.Size(100, 13)
         Me.LabelName.Text = "Name"
@@ -60,6 +62,7 @@ Partial Class AddForm
         '
         'LabelPort
         '
+        Me.LabelPort.AutoSize = True
         Me.LabelPort.Location = New System.Drawing.Point(12, 68)
         Me.LabelPort.Size = New System.Drawing.Size(100, 13)
         Me.LabelPort.Text = "Serial port"
@@ -81,6 +84,7 @@ Partial Class AddForm
         '
         'LabelNetworkPort
         '
+        Me.LabelNetworkPort.AutoSize = True
         Me.LabelNetworkPort.Location = New System.Drawing.Point(12, 94)
         Me.LabelNetworkPort.Size = New System.Drawing.Size(100, 13)
         Me.LabelNetworkPort.Text = "Network port"

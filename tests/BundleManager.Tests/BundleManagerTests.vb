@@ -201,6 +201,18 @@ Public Class BundleManagerTests
                 d.Cancel.PerformClick()
             End Sub)
         Assert.Equal("/usr/bin/app R--", rows)
+        ClickAndAnswer(Of FormSharedPortSetting)(Main.PortSettings,
+            Sub(d)
+                d.ListView1.Items(0).Focused = True
+                d.ListView1.Items(0).Selected = True
+                d.Unsetup.PerformClick()
+                rows = d.ListView1.Items.Count & " " & d.path.Text
+                d.Ok.PerformClick()
+            End Sub)
+        Assert.Equal("0 /usr/bin/app", rows)
+        Dim appPaths As Object = 0, rights As Object = 0
+        Assert.True(SharedPortGetAppPermissions("Complex Bundle 1", MainForm.portSide.portOutput, "COM6", appPaths, rights))
+        Assert.Null(appPaths)
     End Sub
 
     <Fact>
