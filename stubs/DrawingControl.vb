@@ -63,6 +63,7 @@ Namespace Global.Axvgctrl40
         Private Function ShowDrawing(ByVal loaded As XmlDocument) As Boolean
             If loaded.DocumentElement Is Nothing OrElse loaded.DocumentElement.Name <> "vg" Then Return False
             drawing = loaded
+            shapeList.SelectedIndex = -1
             shapeList.Items.Clear()
             Dim sheet As XmlNode = drawing.SelectSingleNode("/vg/sheet")
             If sheet IsNot Nothing Then

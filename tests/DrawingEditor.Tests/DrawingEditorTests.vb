@@ -42,6 +42,8 @@ Public Class DrawingEditorTests
         Dim rows As ListView = Part(Of ListView)(form.AxvgInspector1, "rows")
         Assert.Equal("name=Text5", rows.Items(0).Text & "=" & rows.Items(0).SubItems(1).Text)
         Assert.Contains("bounds=701,466,817,484", rows.Items.Cast(Of ListViewItem).Select(Function(r) r.Text & "=" & r.SubItems(1).Text))
+        form.Button3.PerformClick()
+        Assert.Equal(0, rows.Items.Count)
     End Sub
 
     <Fact>
@@ -63,6 +65,12 @@ Public Class DrawingEditorTests
         form.Axvgctrl1.Design("")
         ClickAndChooseFiles(form.Button1, file)
         Assert.Equal(saved, form.Axvgctrl1.SaveToBuffer())
+        Shapes.SelectedIndex = 0
+        ClickAndChooseFiles(form.Button1, file)
+        Dim rows As ListView = Part(Of ListView)(form.AxvgInspector1, "rows")
+        Assert.Equal(0, rows.Items.Count)
+        Shapes.SelectedIndex = 1
+        Assert.Equal("name=Line1", rows.Items(0).Text & "=" & rows.Items(0).SubItems(1).Text)
         Dim notADrawing As String = Path.Combine(folder, "notes.txt")
         IO.File.WriteAllText(notADrawing, "plain text")
         ClickAndChooseFiles(form.Button1, notADrawing)
