@@ -51,6 +51,8 @@ Public Class PosixTerminal
     End Function
     <DllImport("libc", EntryPoint:="symlink", SetLastError:=True)> Private Shared Function c_symlink(ByVal target As String, ByVal link As String) As Integer
     End Function
+    <DllImport("libc", EntryPoint:="realpath")> Private Shared Function c_realpath(ByVal path As String, ByVal resolved As Text.StringBuilder) As IntPtr
+    End Function
     <DllImport("libc", EntryPoint:="posix_openpt", SetLastError:=True)> Private Shared Function c_posix_openpt(ByVal flags As Integer) As Integer
     End Function
     <DllImport("libc", EntryPoint:="grantpt")> Private Shared Function c_grantpt(ByVal fd As Integer) As Integer
@@ -102,6 +104,12 @@ Public Class PosixTerminal
     ''' <summary>Makes a symbolic link, so a device can be opened under another name.</summary>
     Public Shared Function Link(ByVal target As String, ByVal linkPath As String) As Boolean
         Return c_symlink(target, linkPath) = 0
+    End Function
+
+    ''' <summary>Whether the path, or the device that a link names, is a pseudo-terminal's other end.</summary>
+    Public Shared Function IsPseudoTerminal(ByVal path As String) As Boolean
+        Dim resolved As New Text.StringBuilder(4096)
+        Return c_realpath(path, resolved) <> IntPtr.Zero AndAlso resolved.ToString().StartsWith("/dev/pts/")
     End Function
 
     Public ReadOnly Property BytesToRead As Integer

@@ -83,6 +83,7 @@ Namespace Global.AxSPortLib
         Private knownPorts As List(Of String)
         Private pins() As Boolean
         Private nextPortCheck As Date
+        Private lost As Boolean
 
         Public Event OnRxChar As EventHandler(Of _ISPortAxEvents_OnRxCharEvent)
         Public Event OnCommError As EventHandler(Of _ISPortAxEvents_OnCommErrorEvent)
@@ -150,11 +151,13 @@ Namespace Global.AxSPortLib
             If IsOpened OrElse String.IsNullOrEmpty(name) Then Return False
             Dim device As String = If(Path.IsPathRooted(name), name, Path.Combine(PosixTerminal.LinkFolder, name))
             Try
+                ' Mono's SerialPort cannot open a pseudo-terminal, and its failed try leaves the device
+                ' open: such a device is opened directly.
+                If PosixTerminal.IsPseudoTerminal(device) Then Throw New IOException(device & " is a pseudo-terminal")
                 port = New SerialPort(device)
                 ApplyLine()
                 port.Open()
             Catch ex As IOException
-                ' Mono's SerialPort cannot open a pseudo-terminal: such a device is opened directly.
                 port = Nothing
                 Try
                     tty = PosixTerminal.Open(device)
@@ -167,6 +170,7 @@ Namespace Global.AxSPortLib
                 Return False
             End Try
             pins = Nothing
+            lost = False
             Return True
         End Function
 
@@ -253,7 +257,9 @@ Namespace Global.AxSPortLib
                     Dim pending As Integer = PendingBytes()
                     If pending > 0 Then RaiseEvent OnRxChar(Me, New _ISPortAxEvents_OnRxCharEvent(pending))
                 Catch ex As IOException
-                    RaiseEvent OnCommError(Me, New _ISPortAxEvents_OnCommErrorEvent(0))
+                    ' The device is gone: that is told once.
+                    If Not lost Then RaiseEvent OnCommError(Me, New _ISPortAxEvents_OnCommErrorEvent(0))
+                    lost = True
                 End Try
                 If port IsNot Nothing Then WatchPins()
             End If

@@ -25,7 +25,7 @@ Public Class SerialTerminalTests
     Public Sub Dispose() Implements IDisposable.Dispose
         form.Close()
         otherEnd.Dispose()
-        cable.Kill()
+        If Not cable.HasExited Then cable.Kill()
         cable.WaitForExit()
         Directory.Delete(folder, True)
     End Sub
@@ -59,7 +59,21 @@ Public Class SerialTerminalTests
         Assert.True(form.ComboPort.Enabled)
         Assert.Equal("Open", form.btnOpen.Text)
         Assert.EndsWith(" - close port ttyA", LogText())
+        Assert.DoesNotContain("-> " & Run("readlink", "-f " & Path.Combine(folder, "ttyA")), Run("ls", "-l /proc/" & Process.GetCurrentProcess().Id & "/fd"))
+        OpenAtEvenParity()
+        Assert.True(form.SPort1.IsOpened)
+        cable.Kill()
+        Pump(1000)
+        Assert.Single(form.ListLog.Items.Cast(Of String).Where(Function(l) l.EndsWith(" - OnCommError ")))
+        form.btnOpen.PerformClick()
+        Assert.EndsWith(" - close port ttyA", LogText())
     End Sub
+
+    Private Shared Function Run(ByVal command As String, ByVal arguments As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo(command, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return p.StandardOutput.ReadToEnd()
+        End Using
+    End Function
 
     Private Sub Receive(ByVal text As String)
         otherEnd.Write(System.Text.Encoding.ASCII.GetBytes(text))
