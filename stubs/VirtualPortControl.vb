@@ -105,6 +105,8 @@ Namespace Global.AxVSPortLib
                 Directory.CreateDirectory(PosixTerminal.LinkFolder)
                 If File.Exists(target) OrElse Directory.Exists(target) Then Return False
                 master = PosixTerminal.CreatePseudoTerminal(slavePath)
+                ' A new pseudo-terminal shows no hang-up until its other end has been closed once.
+                PosixTerminal.Open(slavePath).Dispose()
                 If Not PosixTerminal.Link(slavePath, target) Then
                     master.Dispose()
                     master = Nothing
@@ -174,10 +176,8 @@ Namespace Global.AxVSPortLib
                 RaiseEvent OnDCB(Me, New _IVSPortAxEvents_OnDCBEvent)
                 line = now
             End If
-            If open Then
-                Dim pending As Integer = master.BytesToRead
-                If pending > 0 Then RaiseEvent OnRxChar(Me, New _IVSPortAxEvents_OnRxCharEvent(pending))
-            End If
+            Dim pending As Integer = master.BytesToRead
+            If pending > 0 Then RaiseEvent OnRxChar(Me, New _IVSPortAxEvents_OnRxCharEvent(pending))
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)

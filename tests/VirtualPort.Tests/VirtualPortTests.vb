@@ -48,7 +48,13 @@ Public Class VirtualPortTests
 
     <Fact>
     Public Sub AnotherProgramOpensWritesChangesTheLineAndClosesThePort()
-        Dim otherEnd As PosixTerminal = CreateCom6()
+        form.TextBox3.Text = "COM6"
+        form.Button5.PerformClick()
+        Pump(300)
+        Assert.Equal("Virtual Serial Port COM6 created ok!", LogText())
+        Assert.True(form.TextBox3.ReadOnly)
+        Dim otherEnd As PosixTerminal = PosixTerminal.Open(Path.Combine(folder, "COM6"))
+        Pump(300)
         otherEnd.Write(System.Text.Encoding.ASCII.GetBytes("hi"))
         Pump(300)
         otherEnd.SetLine(19200, 0, 8, 0, 0)
@@ -56,6 +62,11 @@ Public Class VirtualPortTests
         otherEnd.Dispose()
         Pump(300)
         Assert.Equal("Virtual Serial Port COM6 created ok!|Virtual Serial Port is opened|2 - byte(s) received|2 - byte(s) read|hi|Baud rate changed to 19200|Virtual Serial Port is closed", LogText())
+        Using quick As PosixTerminal = PosixTerminal.Open(Path.Combine(folder, "COM6"))
+            quick.Write(System.Text.Encoding.ASCII.GetBytes("quick!"))
+        End Using
+        Pump(300)
+        Assert.Contains("|6 - byte(s) received|6 - byte(s) read|quick!", LogText())
     End Sub
 
     <Fact>
