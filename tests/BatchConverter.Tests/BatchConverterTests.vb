@@ -45,6 +45,23 @@ Public Class BatchConverterTests
     End Sub
 
     <Fact>
+    Public Sub BrowseChoosesTheOutputFolderAndCancelKeepsIt()
+        ChooseFolder(folder, "okButton")
+        Assert.Equal(folder, Part(Of TextBox)(form, "tbOutputFolder").Text)
+        ChooseFolder(Path.GetTempPath(), "cancelButton")
+        Assert.Equal(folder, Part(Of TextBox)(form, "tbOutputFolder").Text)
+    End Sub
+
+    Private Sub ChooseFolder(ByVal chosen As String, ByVal button As String)
+        ClickAndAnswer(Of Form)(Part(Of Button)(form, "btnBrowseFolder"),
+            Sub(f)
+                Dim dialog As FolderBrowserDialog = Part(Of FolderBrowserDialog)(f, "owner")
+                dialog.SelectedPath = chosen
+                Part(Of Button)(dialog, button).PerformClick()
+            End Sub, Function(f) f.GetType().Name = "DialogForm")
+    End Sub
+
+    <Fact>
     Public Sub AddListsTheDocumentsAndTheClearButtonsEmptyListAndLog()
         AddDocuments("a.doc", "b.txt")
         Assert.Equal(2, form.lbPPT.Items.Count)

@@ -24,6 +24,13 @@ Public Partial Class FrmMain
         End If
     End Sub
 
+    Private Sub btnBrowseFolder_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnBrowseFolder.Click
+        Dim dlg As FolderBrowserDialog = New FolderBrowserDialog
+        If (dlg.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            tbOutputFolder.Text = dlg.SelectedPath
+        End If
+    End Sub
+
     Private Sub btnClearLog_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClearLog.Click
         tbLog.Clear()
     End Sub
