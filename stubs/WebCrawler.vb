@@ -2,7 +2,8 @@
 ' uses. It crawls over HTTP for real: from the start URL, level by level up to MaxLevel, each URL
 ' fetched once. A page's links are followed unless the NewPage handler sets NoFollow or the page's
 ' robots meta tag says nofollow; a link is taken only when it starts with one of the includes (where
-' there are any) and with none of the excludes. Events are raised on the caller's thread, and
+' there are any) and with none of the excludes. A response that is not text/html is not a page: it
+' is neither handed to NewPage nor searched for links. Events are raised on the caller's thread, and
 ' CrawlURL returns once the crawl has ended.
 Imports System.IO
 Imports System.Net
@@ -110,7 +111,7 @@ Namespace Global.Charlotte
             End While
         End Sub
 
-        ''' <summary>Fetches a page; returnCode is 0 when fetched, else the HTTP status or -1.</summary>
+        ''' <summary>Fetches a page (Nothing when it failed or is not HTML); returnCode is 0 when fetched, else the HTTP status or -1 (also for a URL that is not HTTP).</summary>
         Private Function Fetch(ByVal url As String, ByRef returnCode As Integer) As HTMLPage
             RaiseEvent LoadStatus(url, "Loading")
             Try
@@ -135,12 +136,14 @@ Namespace Global.Charlotte
                     End Try
                     returnCode = 0
                     RaiseEvent LoadStatus(url, "Loaded")
+                    ' A response that is not HTML (a picture, a binary file) is no page.
+                    If Not response.ContentType.StartsWith("text/html", StringComparison.OrdinalIgnoreCase) Then Return Nothing
                     Return New HTMLPage(url, encoding.GetString(content.ToArray()), modified)
                 End Using
             Catch ex As WebException
                 Dim failed As HttpWebResponse = TryCast(ex.Response, HttpWebResponse)
                 returnCode = If(failed Is Nothing, -1, CInt(failed.StatusCode))
-            Catch ex As Exception When TypeOf ex Is UriFormatException OrElse TypeOf ex Is NotSupportedException OrElse TypeOf ex Is IOException
+            Catch ex As Exception When TypeOf ex Is UriFormatException OrElse TypeOf ex Is NotSupportedException OrElse TypeOf ex Is IOException OrElse TypeOf ex Is InvalidCastException
                 returnCode = -1
             End Try
             RaiseEvent LoadStatus(url, "Failed")

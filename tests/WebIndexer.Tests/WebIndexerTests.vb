@@ -104,7 +104,7 @@ Public Class WebIndexerTests
         Assert.Equal("http://127.0.0.1/kept", StartForm(validConnection, prompts).txtOpeningURL.Text)
     End Sub
 
-    ''' <summary>Serves index.html (linking a.html, b.html and a missing page), a.html and b.html, all dated 2020.</summary>
+    ''' <summary>Serves index.html (linking a.html, b.html, a missing page and a picture), a.html, b.html and pic.png, all dated 2020.</summary>
     Private Shared Function ServeSite(ByRef root As String) As HttpListener
         Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
         probe.Start()
@@ -112,9 +112,10 @@ Public Class WebIndexerTests
         probe.Stop()
         root = "http://127.0.0.1:" & port & "/"
         Dim pages As New Dictionary(Of String, String) From {
-            {"/index.html", "<html><head><title>Home</title></head><body>welcome home <a href=""a.html"">A</a> <a href=""/b.html"">B</a> <a href=""missing.html"">M</a></body></html>"},
+            {"/index.html", "<html><head><title>Home</title></head><body>welcome home <a href=""a.html"">A</a> <a href=""/b.html"">B</a> <a href=""missing.html"">M</a> <a href=""pic.png"">P</a></body></html>"},
             {"/a.html", "<html><head><title>Apples</title></head><body>apples grow <a href=""index.html"">home</a></body></html>"},
-            {"/b.html", "<html><head><title>Bees</title></head><body>bees buzz</body></html>"}}
+            {"/b.html", "<html><head><title>Bees</title></head><body>bees buzz</body></html>"},
+            {"/pic.png", "pixels of a picture"}}
         Dim site As New HttpListener
         site.Prefixes.Add(root)
         site.Start()
@@ -127,7 +128,7 @@ Public Class WebIndexerTests
                         context.Response.StatusCode = If(pages.TryGetValue(context.Request.Url.AbsolutePath, page), 200, 404)
                         context.Response.Headers.Add("Last-Modified", "Wed, 01 Jan 2020 00:00:00 GMT")
                         Dim body() As Byte = Text.Encoding.UTF8.GetBytes(If(page, "not found"))
-                        context.Response.ContentType = "text/html; charset=utf-8"
+                        context.Response.ContentType = If(context.Request.Url.AbsolutePath.EndsWith(".png"), "image/png", "text/html; charset=utf-8")
                         context.Response.OutputStream.Write(body, 0, body.Length)
                         context.Response.Close()
                     Loop
@@ -138,35 +139,37 @@ Public Class WebIndexerTests
         Return site
     End Function
 
-    Private Function Index(ByVal root As String) As frmMain
+    Private Function Index(ByVal openingUrl As String) As frmMain
         SaveSetting(Product, "Connection", "String", validConnection)
         Dim prompts As Integer
         Dim form As frmMain = StartForm(validConnection, prompts)
-        form.txtOpeningURL.Text = root & "index.html"
+        form.txtOpeningURL.Text = openingUrl
         ClickAndAnswer(Of Form)(form.btnStartIndexing, Sub(box) box.Close(), Function(f) f.GetType().Name = "MessageBoxForm")
         Return form
     End Function
 
     <Fact>
     Public Sub StartIndexingCrawlsTheSiteIntoTheTreeAndTheDatabase()
+        Assert.Equal("Failed file:///etc/hostname", Index("file:///etc/hostname").stsFooter.Panels(0).Text)
+        Assert.Equal(0, store.Urls.Count)
         Dim root As String = Nothing
         Using site As HttpListener = ServeSite(root)
-            Dim form As frmMain = Index(root)
+            Dim form As frmMain = Index(root & "index.html")
             Dim home As TreeNode = form.tvProgress.Nodes(0)
             Assert.Equal(root & "index.html", home.Text)
             Assert.Equal(Color.Green, home.ForeColor)
-            Assert.Equal({"a.html Green", "b.html Green", "missing.html Red"}, home.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text.Substring(root.Length) & " " & n.ForeColor.Name))
+            Assert.Equal({"a.html Green", "b.html Green", "missing.html Red", "pic.png Green"}, home.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text.Substring(root.Length) & " " & n.ForeColor.Name))
             Assert.Equal("bees buzz", form.txtText.Text)
             Assert.Equal(3, store.Urls.Count)
             Assert.Equal(1, store.Urls(root & "a.html").Words("apples"))
             Dim indexedAt As Date = store.Urls(root & "b.html").IndexedDate
 
-            Index(root)
+            Index(root & "index.html")
             Assert.Equal(indexedAt, store.Urls(root & "b.html").IndexedDate)
 
             store.Urls.Clear()
             File.WriteAllLines(Path.Combine(Application.StartupPath, "Excludes.txt"), {"# kept out", root & "b"})
-            Index(root)
+            Index(root & "index.html")
             Assert.False(store.Urls.ContainsKey(root & "b.html"))
             Assert.True(store.Urls.ContainsKey(root & "a.html"))
             site.Stop()
