@@ -93,6 +93,9 @@ Public Class PosixTerminal
             Throw New IO.IOException("the pseudo-terminal could not be set up")
         End If
         slaveName = name.ToString()
+        ' The master shows a hang-up only after its other end has been closed once: so that a new
+        ' pseudo-terminal shows no program at its other end, that end is opened and closed here.
+        c_close(c_open(slaveName, O_RDWR Or O_NOCTTY Or O_NONBLOCK))
         Dim master As New PosixTerminal(fd)
         Dim termios(63) As Byte
         c_tcgetattr(fd, termios)

@@ -105,8 +105,6 @@ Namespace Global.AxVSPortLib
                 Directory.CreateDirectory(PosixTerminal.LinkFolder)
                 If File.Exists(target) OrElse Directory.Exists(target) Then Return False
                 master = PosixTerminal.CreatePseudoTerminal(slavePath)
-                ' A new pseudo-terminal shows no hang-up until its other end has been closed once.
-                PosixTerminal.Open(slavePath).Dispose()
                 If Not PosixTerminal.Link(slavePath, target) Then
                     master.Dispose()
                     master = Nothing
