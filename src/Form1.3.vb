@@ -83,9 +83,8 @@ Public Class Form1
 
     Private Sub AxVSPort1_OnOpenClose(ByVal sender As Object, ByVal e As AxVSPortLib._IVSPortAxEvents_OnOpenCloseEvent) Handles AxVSPort1.OnOpenClose
         ListBox1.Items.Add(TimeOfDay & " - Virtual Serial Port is " & IIf(e.opened, "opened", "closed"))
-        ' This overrides the ReadOnly state set in Button5_Click whenever the connected program
-        ' opens or closes the port.
-        TextBox3.ReadOnly = Not e.opened
+        ' The terminal box is writable only while the connected program holds the port open.
+        TextBox2.ReadOnly = Not e.opened
     End Sub
 
     Private Sub AxVSPort1_OnRING(ByVal sender As Object, ByVal e As System.EventArgs) Handles AxVSPort1.OnRING
@@ -106,10 +105,12 @@ Public Class Form1
 
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim data As Byte
-        ' A code outside 0 to 255 does not fit a Byte and raises OverflowException.
-        data = Asc(e.KeyChar)
-        AxVSPort1.Write(data, 1)
-        ListBox1.Items.Add(TimeOfDay & " - 1 - byte sent")
+        ' The character goes out as its code page bytes, one at a time: a double-byte character
+        ' gives two.
+        For Each data In System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(e.KeyChar)
+            AxVSPort1.Write(data, 1)
+            ListBox1.Items.Add(TimeOfDay & " - 1 - byte sent")
+        Next
         ' This keeps typed characters out of the terminal box, which only sends them.
         e.Handled = True
     End Sub

@@ -32,6 +32,7 @@ Public Class VirtualPortTests
 
     <Fact>
     Public Sub NewCreatesThePortAndDeleteRemovesIt()
+        Assert.True(form.CheckBox1.FindForm() Is form And form.Label1.FindForm() Is form)
         form.TextBox3.Text = "COM6"
         form.Button5.PerformClick()
         Assert.True(File.Exists(Path.Combine(folder, "COM6")))
@@ -77,6 +78,16 @@ Public Class VirtualPortTests
         Pump(200)
         Assert.Equal({CByte(AscW("k"c))}, otherEnd.Read(10))
         Assert.EndsWith("|1 - byte sent", LogText())
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
+        Try
+            onKeyPress.Invoke(form.TextBox2, {New KeyPressEventArgs(ChrW(&H3042))})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Pump(200)
+        Assert.Equal({CByte(&H82), CByte(&HA0)}, otherEnd.Read(10))
+        Assert.EndsWith("|1 - byte sent|1 - byte sent|1 - byte sent", LogText())
         otherEnd.Dispose()
     End Sub
 
