@@ -48,7 +48,7 @@ Public Class Form1
                     Case 0
                         strTmp = "1"
                     Case 1
-                        strTmp = "1,5"
+                        strTmp = "1.5"
                     Case 2
                         strTmp = "2"
                 End Select
@@ -154,10 +154,12 @@ Public Class Form1
         Dim ch As Char, n As Integer
         Dim byBuffer As Byte
         ch = e.KeyChar
-        ' Convert.ToByte throws OverflowException for characters above 255.
-        byBuffer = Convert.ToByte(ch)
-        n = SPort1.Write(byBuffer, 1)
-        Log("1 - byte sent")
+        ' The character is sent as its ANSI code page bytes, one at a time; Chr reads incoming
+        ' bytes through the same code page.
+        For Each byBuffer In System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(ch)
+            n = SPort1.Write(byBuffer, 1)
+            Log("1 - byte sent")
+        Next
     End Sub
 
     Private Sub ComboBaudrate_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBaudrate.SelectedIndexChanged

@@ -201,18 +201,14 @@ Namespace Global.AxSPortLib
             If flow <> 2 Then port.RtsEnable = (FlowReplace And RtsControl) <> 0
         End Sub
 
-        ''' <summary>"baud,parity,data,stop[,x|p]"; parity is the first letter of none, odd, even, mark or space, stop is 1, "1,5" or 2.</summary>
+        ''' <summary>"baud,parity,data,stop[,x|p]"; parity is the first letter of none, odd, even, mark or space, stop is 1, 1.5 or 2.</summary>
         Public Function InitString(ByVal settings As String) As Boolean
             Dim fields As New List(Of String)(settings.Split(","c).Select(Function(f) f.Trim().ToLowerInvariant()))
             If fields.Count < 4 Then Return False
             BaudRate = CInt(fields(0))
             Parity = CByte("noems".IndexOf(fields(1).Substring(0, 1)))
             Databits = CByte(fields(2))
-            StopBits = If(fields(3) = "2", CByte(2), CByte(0))
-            If fields.Count > 4 AndAlso fields(3) = "1" AndAlso fields(4) = "5" Then
-                StopBits = 1
-                fields.RemoveAt(4)
-            End If
+            StopBits = If(fields(3) = "2", CByte(2), If(fields(3) = "1.5", CByte(1), CByte(0)))
             Dim flow As String = If(fields.Count > 4, fields(4), "")
             HandShake = If(flow = "p", CtsHandshake, DtrControl)
             FlowReplace = If(flow = "x", RtsControl Or AutoTransmit Or AutoReceive, If(flow = "p", RtsHandshake, RtsControl))

@@ -103,6 +103,9 @@ Public Class SerialTerminalTests
         Pump(200)
         Assert.Equal({CByte(AscW("Z"c))}, otherEnd.Read(10))
         Assert.EndsWith(" - 1 - byte sent", LogText())
+        onKeyPress.Invoke(form.TextBox2, {New KeyPressEventArgs(ChrW(&H20AC))})
+        Pump(200)
+        Assert.Equal({CByte(&H80)}, otherEnd.Read(10))
     End Sub
 
     <Fact>
