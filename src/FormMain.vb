@@ -122,7 +122,7 @@ Partial Public Class FormMain
     ''' <param name="e">The <see cref="EventArgs" /> instance containing the event data.</param>
     Private Sub btnRun_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRunHtml.Click
         ' For example, C:\docs\report.xap becomes C:\docs\report.html.
-        Process.Start(_outputXapPath.Replace(".xap", ".html"))
+        Process.Start(Path.ChangeExtension(_outputXapPath, ".html"))
     End Sub
 
     ''' <summary>
@@ -222,7 +222,7 @@ Partial Public Class FormMain
     ''' <param name="e">The <see cref="System.EventArgs"/> instance containing the event data.</param>
     Private Sub btnRunExe_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRunExe.Click
         ' For example, C:\docs\report.xap becomes C:\docs\report.exe.
-        Process.Start(_outputXapPath.Replace(".xap", ".exe"))
+        Process.Start(Path.ChangeExtension(_outputXapPath, ".exe"))
     End Sub
 
     ''' <summary>
