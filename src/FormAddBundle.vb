@@ -60,6 +60,8 @@ Public Class FormAddBundle
         ReDim tmp2(255)
 
         'getting the list of exsting bundles
+        ' True unless a read below fails.
+        UpdateCombo = True
         allBundles = 0
         inBundle = 0
         outBundle = 0
@@ -162,7 +164,6 @@ Public Class FormAddBundle
             MainForm.ShowError("GetBundlesNames")
             UpdateCombo = False
         End If
-        UpdateCombo = True
         Exit Function
     End Function
     Private Sub InAddButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InAddButton.Click
@@ -524,9 +525,9 @@ Public Class FormAddBundle
                     masPorts(i).isMain = False
                     oldText = masPorts(i).name
                     Dim lvi As ListViewItem
-                    ' FindItemWithText returns the first item whose text starts with the given
-                    ' string.
-                    lvi = InPortsListView.FindItemWithText(masPorts(i).name)
+                    ' Only an item whose whole text is the port name matches, so "COM1" does not
+                    ' find "COM10".
+                    lvi = InPortsListView.FindItemWithText(masPorts(i).name, False, 0, False)
                     If masPorts(i).type = MainForm.portType.portReal Then
                         lvi.ImageIndex = 3
                     End If
@@ -555,7 +556,7 @@ Public Class FormAddBundle
                 If StrComp(masPorts(i).name, itemText) = 0 Then
                     masPorts(i).isMain = True
                     Dim lvi As ListViewItem
-                    lvi = InPortsListView.FindItemWithText(itemText)
+                    lvi = InPortsListView.FindItemWithText(itemText, False, 0, False)
                     If masPorts(i).type = MainForm.portType.portReal Then
                         lvi.ImageIndex = 4
                     End If
@@ -603,7 +604,7 @@ Public Class FormAddBundle
                     masPorts(i).isMain = False
                     oldText = masPorts(i).name
                     Dim lvi As ListViewItem
-                    lvi = OutPortsListView.FindItemWithText(masPorts(i).name)
+                    lvi = OutPortsListView.FindItemWithText(masPorts(i).name, False, 0, False)
                     If masPorts(i).type = MainForm.portType.portReal Then
                         lvi.ImageIndex = 3
                     End If
@@ -627,7 +628,7 @@ Public Class FormAddBundle
                 If StrComp(masPorts(i).name, itemText) = 0 Then
                     masPorts(i).isMain = True
                     Dim lvi As ListViewItem
-                    lvi = OutPortsListView.FindItemWithText(itemText)
+                    lvi = OutPortsListView.FindItemWithText(itemText, False, 0, False)
                     If masPorts(i).type = MainForm.portType.portReal Then
                         lvi.ImageIndex = 4
                     End If

@@ -178,7 +178,11 @@ Public Class FormRealPortSettings
         End If
         If (Me.RadioButton2.Checked = True) Then
             ' The combos are editable, so the text is converted implicitly and must be numeric.
-            ' For example, "9600" becomes 9600, while other text throws.
+            ' For example, "9600" becomes 9600; other text is refused and the dialog stays open.
+            If Not IsNumeric(Me.ComboBaudrate.Text) Or Not IsNumeric(Me.ComboDatabits.Text) Then
+                MsgBox("Baud rate and data bits must be numbers.")
+                Exit Sub
+            End If
             br = Me.ComboBaudrate.Text
             db = Me.ComboDatabits.Text
             ' CompareMethod.Text makes the match case-insensitive. Unmatched text leaves the local
@@ -204,7 +208,7 @@ Public Class FormRealPortSettings
             End If
 
             If (StrComp("1 stop bit", Me.ComboStopbits.Text, CompareMethod.Text) = 0) Then
-                sb = 1
+                sb = 0
             End If
 
             If (StrComp("2 stop bit", Me.ComboStopbits.Text, CompareMethod.Text) = 0) Then

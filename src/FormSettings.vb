@@ -10,21 +10,24 @@ Public Class FormSettings
     Private Pval As Boolean
 
     Private Sub FormSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' One variable serves all four reads, so each checkbox takes whatever the preceding call
-        ' left in it.
+        ' One variable serves all four reads. It is cleared before each one, so a failed read,
+        ' which is logged, leaves its checkbox unchecked.
         Dim Target As Boolean
 
-        OptionGetPortToPrint(Target)
+        If Not OptionGetPortToPrint(Target) Then MainForm.ShowError("OptionGetPortToPrint")
         chkPrint.Checked = Target
         Pval = Target
 
-        OptionGetIgnoreErrorsOnPortCreation(Target)
+        Target = False
+        If Not OptionGetIgnoreErrorsOnPortCreation(Target) Then MainForm.ShowError("OptionGetIgnoreErrorsOnPortCreation")
         chkIgnore.Checked = Target
 
-        OptionGetPortsAutoOpen(Target)
+        Target = False
+        If Not OptionGetPortsAutoOpen(Target) Then MainForm.ShowError("OptionGetPortsAutoOpen")
         chkAutoOpen.Checked = Target
 
-        OptionGetBaudrateEmulation(Target)
+        Target = False
+        If Not OptionGetBaudrateEmulation(Target) Then MainForm.ShowError("OptionGetBaudrateEmulation")
         chkEmulation.Checked = Target
     End Sub
 

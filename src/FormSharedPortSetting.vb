@@ -75,7 +75,7 @@ Public Class FormSharedPortSetting
                     listItem = ListView1.Items.Add(CStr(listAppPerm(j)))
 
                     ' Codes are bit sums: 1 read, 2 write, 4 control. For example, 5 is read plus
-                    ' control, shown as "R-C". A code outside 0 to 7 adds no access column.
+                    ' control, shown as "R-C". A code outside 0 to 7 is shown as "---".
                     If StrComp(listPerm(j), "0") = 0 Then
                         listSubItemAccess = listItem.SubItems.Add("---")
                     End If
@@ -99,6 +99,9 @@ Public Class FormSharedPortSetting
                     End If
                     If StrComp(listPerm(j), "7") = 0 Then
                         listItem.SubItems.Add("RWC")
+                    End If
+                    If listItem.SubItems.Count = 1 Then
+                        listItem.SubItems.Add("---")
                     End If
                 Next
             End If
@@ -142,8 +145,9 @@ Public Class FormSharedPortSetting
             Permissions = Permissions & "-"
         End If
 
-        ' An existing row is updated instead of adding a second row for the same path.
-        tmp = ListView1.FindItemWithText(path.Text)
+        ' An existing row is updated instead of adding a second row for the same path; only the
+        ' whole path matches.
+        tmp = ListView1.Items.Cast(Of ListViewItem).FirstOrDefault(Function(item) StrComp(item.Text, path.Text, CompareMethod.Text) = 0)
         If tmp Is Nothing Then
             listCustomItem = ListView1.Items.Add(path.Text)
             listCustomItem.SubItems.Add(Permissions)
@@ -209,7 +213,9 @@ Public Class FormSharedPortSetting
 
         ' Existing permissions are deleted before the list is written, so rows removed with Clear
         ' are dropped from the driver.
-        SharedDelAllPermissions(bundleNameAsString, side, portNameAsString)
+        If Not SharedDelAllPermissions(bundleNameAsString, side, portNameAsString) Then
+            MainForm.ShowError("SharedDelAllPermissions")
+        End If
 
         ' Reverses the load mapping, turning the mask back into the bit sum, e.g. "RW-" gives 3.
         For j = 0 To ListView1.Items.Count - 1

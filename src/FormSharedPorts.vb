@@ -38,6 +38,8 @@ Public Class FormSharedPorts
         ' With no space, w1 is 0 and Substring fails, so the whole remainder stays as the port
         ' name.
         PortName = PortName.Substring(0, w1 - 1)
+        ' Errors past the parsing are not skipped.
+        On Error GoTo 0
 
         gPortName = PortName
 
@@ -89,9 +91,9 @@ Public Class FormSharedPorts
                     appnode.Nodes.Add("", appinfo, "rwc", "rwc")
 
                     dataSent = "Data sent: " & applications(num)(3) & " Bytes"
-                    appnode.Nodes.Add("", dataSent, "recieve", "recieve")
+                    appnode.Nodes.Add("", dataSent, "Sent", "Sent")
                     dataRecieved = "Data recieved: " & applications(num)(2) & " Bytes"
-                    appnode.Nodes.Add("", dataRecieved, "Sent", "Sent")
+                    appnode.Nodes.Add("", dataRecieved, "recieve", "recieve")
 
                 Next
 

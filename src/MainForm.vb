@@ -70,6 +70,9 @@ Public Class MainForm
         Dim KeyOut As String
 
         MainTreeView.Nodes.Clear() ' clear all items from the tree
+        ' Clearing drops the selection, so the buttons that depend on it are disabled.
+        PortSettings.Enabled = False
+        Share.Enabled = False
 
         ' If the service returns no bundles, Bundles is not an array. The tree is then left empty
         ' and the function still returns True.

@@ -66,6 +66,8 @@ Public Class BundleManagerTests
         Assert.True(Main.PortSettings.Enabled And Not Main.Share.Enabled)
         Select_("Complex Bundle 1\OUT\COM6")
         Assert.True(Main.PortSettings.Enabled And Main.Share.Enabled)
+        AddSampleBundleOnOtherPorts()
+        Assert.False(Main.PortSettings.Enabled Or Main.Share.Enabled)
     End Sub
 
     <Fact>
@@ -175,12 +177,30 @@ Public Class BundleManagerTests
                 d.Cancel.PerformClick()
             End Sub)
         Assert.Equal("False,9600", shown)
+        Dim warning As List(Of String) = Nothing
+        ClickAndAnswer(Of FormRealPortSettings)(Main.PortSettings,
+            Sub(d)
+                d.RadioButton2.Checked = True
+                d.ComboBaudrate.Text = "fast"
+                warning = AnswerMessageBox()
+                d.Ok.PerformClick()
+                Pump()
+                shown = d.Visible.ToString()
+                d.ComboBaudrate.Text = "9600"
+                d.Ok.PerformClick()
+            End Sub)
+        Assert.Single(warning)
+        Assert.Equal("True", shown)
+        Dim baudrate, parity, databits, stopbits, flow As Integer
+        Assert.True(BundleGetRealPortParameters("Complex Bundle 1", MainForm.portSide.portOutput, "COM7", baudrate, parity, databits, stopbits, flow))
+        Assert.Equal({9600, 0}, {baudrate, stopbits})
     End Sub
 
     <Fact>
     Public Sub SharedPortSettingsSaveTheApplicationRights()
         AddSampleBundle()
         Select_("Complex Bundle 1\OUT\COM6")
+        Dim rows As String = ""
         ClickAndAnswer(Of FormSharedPortSetting)(Main.PortSettings,
             Sub(d)
                 d.path.Text = "/usr/bin/app"
@@ -192,9 +212,14 @@ Public Class BundleManagerTests
                 d.Setup.PerformClick()
                 d.ListView1.FindItemWithText("/usr/bin/other").Focused = True
                 d.Unsetup.PerformClick()
+                d.path.Text = "/usr/bin/ap"
+                d.Setup.PerformClick()
+                rows = String.Join(";", d.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                d.ListView1.Items(d.ListView1.Items.Count - 1).Focused = True
+                d.Unsetup.PerformClick()
                 d.Ok.PerformClick()
             End Sub)
-        Dim rows As String = ""
+        Assert.Equal("/usr/bin/app;/usr/bin/ap", rows)
         ClickAndAnswer(Of FormSharedPortSetting)(Main.PortSettings,
             Sub(d)
                 rows = String.Join(";", d.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text))
@@ -213,6 +238,12 @@ Public Class BundleManagerTests
         Dim appPaths As Object = 0, rights As Object = 0
         Assert.True(SharedPortGetAppPermissions("Complex Bundle 1", MainForm.portSide.portOutput, "COM6", appPaths, rights))
         Assert.Null(appPaths)
+        SharedPortSetPermissionsForApp("Complex Bundle 1", MainForm.portSide.portOutput, "COM6", "/usr/bin/odd", 8)
+        SharedPortSetPermissionsForApp("Complex Bundle 1", MainForm.portSide.portOutput, "COM6", "/usr/bin/app", 3)
+        ClickAndAnswer(Of FormSharedPortSetting)(Main.PortSettings, Sub(d) d.Ok.PerformClick())
+        Assert.True(SharedPortGetAppPermissions("Complex Bundle 1", MainForm.portSide.portOutput, "COM6", appPaths, rights))
+        Assert.Equal({"/usr/bin/odd", "/usr/bin/app"}, appPaths)
+        Assert.Equal({0, 3}, rights)
     End Sub
 
     <Fact>
