@@ -2,7 +2,8 @@
 ' documents is not rebuilt: for each document (or once for all with -single) it writes a placeholder
 ' .swf named after the document, and an .html page that embeds it unless -flashonly is given.
 ' Arguments: the document names, -o "<folder>" (created when missing), -single, -flashonly, and -d to
-' delete the originals afterwards. Each step is reported on standard output.
+' delete the originals afterwards. Each step is reported on standard output, each error on standard
+' error.
 Imports System.IO
 
 Module FlashConverter
@@ -31,11 +32,11 @@ Module FlashConverter
                 File.ReadAllBytes(document)
                 readable.Add(document)
             Catch ex As Exception
-                Console.WriteLine("Error: cannot read '" & document & "': " & ex.Message)
+                Console.Error.WriteLine("Error: cannot read '" & document & "': " & ex.Message)
             End Try
         Next
         If readable.Count = 0 Then
-            Console.WriteLine("Error: no document to convert")
+            Console.Error.WriteLine("Error: no document to convert")
             Return 1
         End If
         If outputFolder IsNot Nothing AndAlso Not Directory.Exists(outputFolder) Then

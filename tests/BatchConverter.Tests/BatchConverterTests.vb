@@ -77,10 +77,12 @@ Public Class BatchConverterTests
     <Fact>
     Public Sub ConvertWritesAMovieAndAPagePerDocumentIntoTheOutputFolder()
         AddDocuments("a.doc", "b.txt")
+        form.lbPPT.Items.Add(Path.Combine(folder, "gone.doc"))
         Part(Of CheckBox)(form, "chkOutputFolder").Checked = True
         Part(Of TextBox)(form, "tbOutputFolder").Text = Path.Combine(folder, "out")
         ConvertAndWait()
         Assert.Contains("Written '" & Path.Combine(folder, "out", "a.swf") & "'", form.tbLog.Text)
+        Assert.Contains("Error: cannot read '" & Path.Combine(folder, "gone.doc") & "'", form.tbLog.Text)
         Assert.Equal("a.html,a.swf,b.html,b.swf", Outputs())
     End Sub
 

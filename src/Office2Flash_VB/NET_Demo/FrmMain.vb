@@ -72,9 +72,11 @@ Public Partial Class FrmMain
             oProcess.Start()
 
             AddHandler oProcess.OutputDataReceived, AddressOf Me.OnOutputDataReceived
+            AddHandler oProcess.ErrorDataReceived, AddressOf Me.OnOutputDataReceived
             ' Reading is asynchronous, so the click returns without waiting for the converter to
-            ' finish.
+            ' finish. Both streams are read, so a full error pipe cannot stall the converter.
             oProcess.BeginOutputReadLine()
+            oProcess.BeginErrorReadLine()
 
         Catch ex As Exception
             SetText("ERROR: " & ex.Message)
