@@ -341,6 +341,7 @@ Public Class MainForm
         Dim frmAddForm As AddForm
         frmAddForm = New AddForm
         Me.DialogResult = frmAddForm.ShowDialog()
+        frmAddForm.Dispose()
 
         ' The tree is rebuilt only when the dialog ends with OK, and a cancelled dialog leaves it
         ' untouched.
@@ -365,6 +366,7 @@ Public Class MainForm
                 ' itself.
                 frmEditForm.id = tmpname
                 Me.DialogResult = frmEditForm.ShowDialog()
+                frmEditForm.Dispose()
 
                 If Me.DialogResult = Windows.Forms.DialogResult.OK Then
                     RefreshTree()
