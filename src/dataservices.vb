@@ -20,11 +20,13 @@ Friend Class DataServices
         ' is prompted.
         Dim strConnectionString As String = _
             GetSetting(Application.ProductName, "Connection", "String", "ÿÿÿÿÿÿÿÿ")
+        Dim bPrompted As Boolean
 
         '====
         '==== if the connection string is invalid, prompt the user to fix it.
         '====
         If (strConnectionString.IndexOfAny("ÿ".ToCharArray) >= 0) Then
+            bPrompted = True
             strConnectionString = _
                InputBox("Connection string?", "Connection String", strConnectionString)
             ' An empty reply is not saved. Opening then fails, and the Catch block saves the
@@ -38,8 +40,9 @@ Friend Class DataServices
         Catch ex As Exception
             MsgBox("Connection string appears to be invalid")
             ' The saved template also contains "ÿ", so the next start prompts again with it as the
-            ' editable default.
-            SaveSetting( _
+            ' editable default. A string saved earlier whose server cannot be reached now (a network
+            ' error, class 20) is kept for the next start instead.
+            If bPrompted Or Not (TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Class >= 20) Then SaveSetting( _
                     Application.ProductName, _
                     "Connection", _
                     "String", _
@@ -81,10 +84,10 @@ Friend Class DataServices
                 ' If no spaces found, then just truncate at the n byte mark
                 If (lTruncate = 0) Then
                     ' A spaceless remainder shorter than 8000 becomes one last piece. A longer one
-                    ' ends indexing here.
+                    ' is cut after character 7999, and character 8000 is dropped like a space.
                     lTruncate = Len(strContent) + 1
                     If (lTruncate > 8000) Then
-                        Return
+                        lTruncate = 8000
                     End If
                 End If
                 ' Call the index words function on the first portion of the contents

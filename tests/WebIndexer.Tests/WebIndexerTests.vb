@@ -80,6 +80,12 @@ Public Class WebIndexerTests
         AnswerMessageBox()
         StartForm("Data Source=127.0.0.1,1;Connect Timeout=2", prompts)
         Assert.Equal(1, prompts)
+        Dim saved As String = "Data Source=127.0.0.1,1;Initial Catalog=dbWebLex;User ID=a;Password=b;Connect Timeout=2"
+        SaveSetting(Product, "Connection", "String", saved)
+        AnswerMessageBox()
+        StartForm(saved, prompts)
+        Assert.Equal(0, prompts)
+        Assert.Equal(saved, GetSetting(Product, "Connection", "String"))
     End Sub
 
     <Fact>
