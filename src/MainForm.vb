@@ -29,7 +29,7 @@ Public Class MainForm
     ''' <summary>
     ''' A failed disconnect is only logged, and the form still closes.
     ''' </summary>
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If DisconnectFromService() = False Then 'disconnect from service
             ShowError("DisconnectFromService")
         End If
@@ -40,7 +40,7 @@ Public Class MainForm
     ''' The tree is built even when the connection fails, so the failure of GetBundlesNames also
     ''' shows in the log. Port buttons stay disabled in both cases because no node is selected yet.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Here we try to connect to local service
         If ConnectToLocalService() = True Then
             PortSettings.Enabled = False
@@ -141,7 +141,6 @@ Public Class MainForm
         Dim PortName As String ' port node name (index) in the tree
         Dim PortText As String ' port node displayed text 
         Dim ptype ' acceptable values  1 - real, 2 - virtual, 4 - shared
-        Dim ObjectObjectPortName As Object
 
 
         ' receive main port to right side of new bundle
@@ -173,14 +172,14 @@ Public Class MainForm
                         mainport_ = False
                     End If
 
-                    ObjectObjectPortName = 0 ' init by 0
+                    ptype = 0 ' init by 0
                     ' The tree shows one image per type and state, so the type is needed before a
                     ' node can be added.
-                    If BundleGetPortType(sBundle, side, CStr(Ports(Port)), ObjectObjectPortName) = True Then ' we are trying to receive type of device and its state
+                    If BundleGetPortType(sBundle, side, CStr(Ports(Port)), ptype) = True Then ' we are trying to receive type of device and its state
 
                         ' The type is tested for equality with single values. A value other than
                         ' 1, 2 or 4 matches no branch, and that port gets no node.
-                        If ObjectObjectPortName = portType.portReal Then ' It is real tree item
+                        If ptype = portType.portReal Then ' It is real tree item
                             If mainport_ = True Then ' it is main item 
                                 If BundleGetPortState(sBundle, side, Ports(Port)) = True Then
                                     node.Nodes.Add(PortName, PortText, "RealMain", "RealMain") ' add port node
@@ -196,7 +195,7 @@ Public Class MainForm
                             End If
                         End If
 
-                        If ObjectObjectPortName = portType.portVirtual Then ' It is virtual network tree item
+                        If ptype = portType.portVirtual Then ' It is virtual network tree item
                             If mainport_ = True Then ' it is main item
                                 If BundleGetPortState(sBundle, side, Ports(Port)) = True Then
                                     node.Nodes.Add(PortName, PortText, "VirtualMain", "VirtualMain") ' add virtualMain node to the tree
@@ -212,7 +211,7 @@ Public Class MainForm
                             End If
                         End If
 
-                        If ObjectObjectPortName = portType.portShared Then ' It is shared  tree item
+                        If ptype = portType.portShared Then ' It is shared  tree item
                             If mainport_ = True Then ' it is main item 
                                 If BundleGetPortState(sBundle, side, Ports(Port)) = True Then
                                     node.Nodes.Add(PortName, PortText, "SharedMain", "SharedMain") ' add sharedMain node to the tree
@@ -252,7 +251,7 @@ Public Class MainForm
         Dim SubBundles
         Dim i As Long
         Dim d As Long
-        Dim AppNames
+        Dim PortNames
         log.Items.Clear()
         Bundles = 0
         ' receive list of all bundles
@@ -261,14 +260,13 @@ Public Class MainForm
 
                 For i = LBound(Bundles) To UBound(Bundles)
                     ' inside all subtree for bundles and delete all possible permissions
-                    AppNames = 0
-                    ' Side 0 is portInput and 1 is portOutput. Permissions are removed from the
-                    ' ports on both sides before the bundle itself is deleted. Deletion goes ahead
-                    ' whatever these calls return.
-                    If GetPortsNamesByBundleAndSide(Bundles(i), 0, AppNames) Then
-                        If IsArray(AppNames) Then
-                            For d = LBound(AppNames) To UBound(AppNames)
-                                SharedDelAllPermissions(Bundles(i), 0, AppNames(d))
+                    PortNames = 0
+                    ' Permissions are removed from the ports on both sides before the bundle itself
+                    ' is deleted. Deletion goes ahead whatever these calls return.
+                    If GetPortsNamesByBundleAndSide(Bundles(i), portSide.portInput, PortNames) Then
+                        If IsArray(PortNames) Then
+                            For d = LBound(PortNames) To UBound(PortNames)
+                                SharedDelAllPermissions(Bundles(i), portSide.portInput, PortNames(d))
                             Next
                         End If
                     Else
@@ -276,11 +274,11 @@ Public Class MainForm
                     End If
 
                     ' inside all subtree for bundles and delete all possible permissions
-                    AppNames = 0
-                    If GetPortsNamesByBundleAndSide(Bundles(i), 1, AppNames) Then
-                        If IsArray(AppNames) Then
-                            For d = LBound(AppNames) To UBound(AppNames)
-                                SharedDelAllPermissions(Bundles(i), 1, AppNames(d))
+                    PortNames = 0
+                    If GetPortsNamesByBundleAndSide(Bundles(i), portSide.portOutput, PortNames) Then
+                        If IsArray(PortNames) Then
+                            For d = LBound(PortNames) To UBound(PortNames)
+                                SharedDelAllPermissions(Bundles(i), portSide.portOutput, PortNames(d))
                             Next
                         End If
                     Else
@@ -310,7 +308,7 @@ Public Class MainForm
         Dim IsMain As Boolean
         Dim i As Long
         Dim d As Long
-        Dim AppNames, SubBundles
+        Dim PortNames, SubBundles
 
         If MainTreeView.SelectedNode Is Nothing Then
             Exit Sub
@@ -343,13 +341,13 @@ Public Class MainForm
                     If StrComp(Bundles(i), bundle, vbTextCompare) = 0 Then
 
                         'look inside all subtree for bundles and delete all possible permissions
-                        AppNames = 0
+                        PortNames = 0
                         ' The same cleanup as in DelAll_Click: permissions on both sides first,
                         ' then the bundle.
-                        If GetPortsNamesByBundleAndSide(Bundles(i), 0, AppNames) Then
-                            If IsArray(AppNames) Then
-                                For d = LBound(AppNames) To UBound(AppNames)
-                                    SharedDelAllPermissions(Bundles(i), 0, AppNames(d))
+                        If GetPortsNamesByBundleAndSide(Bundles(i), portSide.portInput, PortNames) Then
+                            If IsArray(PortNames) Then
+                                For d = LBound(PortNames) To UBound(PortNames)
+                                    SharedDelAllPermissions(Bundles(i), portSide.portInput, PortNames(d))
                                 Next
                             End If
                         Else
@@ -357,11 +355,11 @@ Public Class MainForm
                         End If
 
                         'look inside all subtree for bundles and delete all possible permissions
-                        AppNames = 0
-                        If GetPortsNamesByBundleAndSide(Bundles(i), 1, AppNames) Then
-                            If IsArray(AppNames) Then
-                                For d = LBound(AppNames) To UBound(AppNames)
-                                    SharedDelAllPermissions(Bundles(i), 1, AppNames(d))
+                        PortNames = 0
+                        If GetPortsNamesByBundleAndSide(Bundles(i), portSide.portOutput, PortNames) Then
+                            If IsArray(PortNames) Then
+                                For d = LBound(PortNames) To UBound(PortNames)
+                                    SharedDelAllPermissions(Bundles(i), portSide.portOutput, PortNames(d))
                                 Next
                             End If
                         Else
@@ -495,7 +493,7 @@ Public Class MainForm
         Dim IsMain As Boolean
         Dim i As Long
         Dim d As Long
-        Dim AppNames, SubBundles
+        Dim PortNames, SubBundles
 
         If MainTreeView.SelectedNode Is Nothing Then
             Exit Sub
