@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Public Class FormAddBundle
 
     ''' <summary>
@@ -42,7 +41,7 @@ Public Class FormAddBundle
         ' whatever its type. allCOM holds "COM1" at index 0 through "COM256" at index 255; used
         ' names are blanked to "" and skipped when filling.
         Dim i, j, k As Integer
-        Dim allCOM(255), tmp(), tmp2(), num As String
+        Dim allCOM(255), num As String
         Dim allBundles, inBundle, outBundle As Object
         Dim pos As Integer
 
@@ -54,10 +53,6 @@ Public Class FormAddBundle
         For i = 1 To 256
             allCOM(i - 1) = "COM" & Trim(Str(i))
         Next
-
-        'allocation of temp buffer
-        ReDim tmp(255)
-        ReDim tmp2(255)
 
         'getting the list of exsting bundles
         ' True unless a read below fails.
@@ -71,7 +66,7 @@ Public Class FormAddBundle
                 'walk through all bundles
                 For i = LBound(allBundles) To UBound(allBundles)
                     'get the list of ports on the first side of bundle
-                    If GetPortsNamesByBundleAndSide(allBundles(i), 0, inBundle) Then
+                    If GetPortsNamesByBundleAndSide(allBundles(i), MainForm.portSide.portInput, inBundle) Then
                         'if bundle contains ports on the first side
                         If IsArray(inBundle) Then
                             'walk through every port in bundle
@@ -102,7 +97,7 @@ Public Class FormAddBundle
                         UpdateCombo = False
                     End If
                     'get the list of ports on the second side of bundle
-                    If GetPortsNamesByBundleAndSide(allBundles(i), 1, outBundle) Then
+                    If GetPortsNamesByBundleAndSide(allBundles(i), MainForm.portSide.portOutput, outBundle) Then
                         'if bundle contains ports on the second side
                         If IsArray(outBundle) Then
 
@@ -200,8 +195,8 @@ Public Class FormAddBundle
         'add to the ports table
         tmpPS.name = tmpTextSelected
         tmpPS.side = MainForm.portSide.portInput
-        ' 0 converts to False; a new port is not main until Set As Main is used.
-        tmpPS.isMain = 0
+        ' A new port is not main until Set As Main is used.
+        tmpPS.isMain = False
 
         ' Load checks Real, and the radio buttons of one group box are mutually exclusive, so one
         ' of these three branches runs.
@@ -275,7 +270,7 @@ Public Class FormAddBundle
         'add to the ports table
         tmpPS.name = tmpTextSelected
         tmpPS.side = MainForm.portSide.portOutput
-        tmpPS.isMain = 0
+        tmpPS.isMain = False
 
         If OutOptionReal.Checked Then
             'add port to the bundle - real
