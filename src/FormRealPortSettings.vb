@@ -59,22 +59,22 @@ Public Class FormRealPortSettings
         Me.ComboStopbits.SelectedIndex = 0
         Me.ComboFlow.SelectedIndex = 2
 
-        Dim str As String
+        Dim bundle As String
         ' The tree is expected to hold bundle > side ("IN"/"OUT") > port, with the port node
         ' selected. Any other shape throws here.
-        str = MainForm.MainTreeView.SelectedNode.Parent.Parent.Text
+        bundle = MainForm.MainTreeView.SelectedNode.Parent.Parent.Text
         Dim port As String
         Dim side As MainForm.portSide
-        Dim tmp As String
-        tmp = MainForm.MainTreeView.SelectedNode.Parent.Text
+        Dim sideText As String
+        sideText = MainForm.MainTreeView.SelectedNode.Parent.Text
         port = MainForm.MainTreeView.SelectedNode.Text
         ' If the side node's text is neither "IN" nor "OUT", side keeps its default enum value.
-        If (tmp = "IN") Then
+        If (sideText = "IN") Then
             side = MainForm.portSide.portInput
-        ElseIf (tmp = "OUT") Then
+        ElseIf (sideText = "OUT") Then
             side = MainForm.portSide.portOutput
         End If
-        gBundleName = str
+        gBundleName = bundle
         gPortName = port
         gSide = side
 
@@ -85,7 +85,7 @@ Public Class FormRealPortSettings
         fc = 0
         ' Parameters come back by reference. A code that matches no branch below leaves the preset
         ' default in the combo.
-        ret = BundleGetRealPortParameters(str, side, port, br, pr, db, sb, fc)
+        ret = BundleGetRealPortParameters(bundle, side, port, br, pr, db, sb, fc)
         If (ret = True) Then
             ' On success custom mode is selected. On failure neither option is checked, so Apply
             ' writes nothing and only closes.

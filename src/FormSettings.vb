@@ -48,9 +48,9 @@ Public Class FormSettings
         OptionSetAutoOpenPort(chkAutoOpen.CheckState)
         OptionSetBaudrateEmulation(chkEmulation.CheckState)
 
-        If chkPrint.CheckState <> pval Then
+        If chkPrint.CheckState <> Pval Then
             ' The notice appears only when printer access was off when the form loaded.
-            If pval = False Then
+            If Pval = False Then
                 MsgBox("Since now on all virtual and shared ports you create will be available to printers, however, you need to restart 'Print Spooler' service to activate this feature, or reboot your PC.")
             End If
             OptionSetPortToPrint(chkPrint.CheckState)

@@ -1,5 +1,4 @@
 Option Explicit On 
-Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' Edits the per-application rights of the port selected in MainForm's tree. Changes stay in the
@@ -26,7 +25,6 @@ Public Class FormSharedPortSetting
         Dim j As Integer
         Dim side As MainForm.portSide
         Dim listItem As ListViewItem
-        Dim listSubItemAccess As ListViewItem.ListViewSubItem
         Dim tmpPos As Integer
         Dim TreeViewNameSubString As String
 
@@ -77,7 +75,7 @@ Public Class FormSharedPortSetting
                     ' Codes are bit sums: 1 read, 2 write, 4 control. For example, 5 is read plus
                     ' control, shown as "R-C". A code outside 0 to 7 is shown as "---".
                     If StrComp(listPerm(j), "0") = 0 Then
-                        listSubItemAccess = listItem.SubItems.Add("---")
+                        listItem.SubItems.Add("---")
                     End If
                     If StrComp(listPerm(j), "1") = 0 Then
                         listItem.SubItems.Add("R--")
@@ -202,7 +200,7 @@ Public Class FormSharedPortSetting
         Dim bundleNameAsString As String
         Dim portNameAsString As String
         Dim path As String
-        Dim ret As Long
+        Dim permission As Long
         Dim i As Integer
         Dim j As Integer
         Dim side As MainForm.portSide
@@ -220,34 +218,34 @@ Public Class FormSharedPortSetting
         ' Reverses the load mapping, turning the mask back into the bit sum, e.g. "RW-" gives 3.
         For j = 0 To ListView1.Items.Count - 1
             If StrComp(ListView1.Items(j).SubItems(1).Text, "---") = 0 Then
-                ret = 0
+                permission = 0
             End If
             If StrComp(ListView1.Items(j).SubItems(1).Text, "R--") = 0 Then
-                ret = 1
+                permission = 1
             End If
             If StrComp(ListView1.Items(j).SubItems(1).Text, "-W-") = 0 Then
-                ret = 2
+                permission = 2
             End If
             If StrComp(ListView1.Items(j).SubItems(1).Text, "RW-") = 0 Then
-                ret = 3
+                permission = 3
             End If
             If StrComp(ListView1.Items(j).SubItems(1).Text, "--C") = 0 Then
-                ret = 4
+                permission = 4
             End If
             If StrComp(ListView1.Items(j).SubItems(1).Text, "R-C") = 0 Then
-                ret = 5
+                permission = 5
             End If
             If StrComp(ListView1.Items(j).SubItems(1).Text, "-WC") = 0 Then
-                ret = 6
+                permission = 6
             End If
             If StrComp(ListView1.Items(j).SubItems(1).Text, "RWC") = 0 Then
-                ret = 7
+                permission = 7
             End If
 
             path = ListView1.Items(j).Text
 
             ' A failed row shows an error, and the remaining rows are still written.
-            If Not SharedPortSetPermissionsForApp(bundleNameAsString, side, portNameAsString, path, ret) Then
+            If Not SharedPortSetPermissionsForApp(bundleNameAsString, side, portNameAsString, path, permission) Then
                 MainForm.ShowError("SharedPortSetPermissionsForApp")
             End If
         Next

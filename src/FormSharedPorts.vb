@@ -43,7 +43,7 @@ Public Class FormSharedPorts
 
         gPortName = PortName
 
-        BuildTree((PortName))
+        BuildTree(PortName)
 
 
     End Sub
@@ -60,7 +60,6 @@ Public Class FormSharedPorts
 
         Dim applications As Object = 0
         Dim num As Long
-        Dim s As Object
         Dim appnode As TreeNode
         Dim appname, appinfo, dataRecieved, dataSent As String
 
@@ -71,8 +70,6 @@ Public Class FormSharedPorts
                 ' Each record holds the name (0), access bits (1), bytes received (2) and bytes
                 ' sent (3).
                 For num = LBound(applications) To UBound(applications)
-                    s = applications(num)(1)
-
                     appname = applications(num)(0)
                     appnode = nAppsNode.Nodes.Add("app", appname, "App", "App")
 
