@@ -1,5 +1,3 @@
-Imports System.Runtime.InteropServices
-
 Public Class MainForm
 
     ''' <summary>
@@ -100,15 +98,15 @@ Public Class MainForm
         TreeView.Nodes.Clear()
         ' The service replaces this 0 with an array of ids. If the result is not an array, the
         ' tree stays empty after the clear above.
-        Dim name As Object = 0
-        Dim tmp_connection As Boolean
-        If sec_GetConnectionsList(name) Then
-            If IsArray(name) Then
-                For i = LBound(name) To UBound(name)
+        Dim connections As Object = 0
+        Dim port_is_real As Boolean
+        If sec_GetConnectionsList(connections) Then
+            If IsArray(connections) Then
+                For i = LBound(connections) To UBound(connections)
                     ' Only integer entries are treated as connection ids. Any other entry in the
                     ' list is skipped without a node.
-                    If (VarType(name(i)) = VariantType.Integer) Then
-                        id = name(i)
+                    If (VarType(connections(i)) = VariantType.Integer) Then
+                        id = connections(i)
                         Dim str_state As String = ""
                         ' These variables live outside the per-connection scope. Resetting them to
                         ' 0 keeps a failed read from showing the previous connection's value.
@@ -131,19 +129,19 @@ Public Class MainForm
                         bRet = sec_GetParam(CInt(id), "status.port.settings", tmp_port_iossettings_data)
                         ' The port counts as real unless port.type reads "Virtual" in any letter
                         ' case, including when the value is missing or unrecognised.
-                        tmp_connection = True
+                        port_is_real = True
                         If Not tmp_port_type Is Nothing Then
                             If StrComp(tmp_port_type.ToString, "Real", vbTextCompare) = 0 Then
-                                tmp_connection = True
+                                port_is_real = True
                             ElseIf StrComp(tmp_port_type.ToString, "Virtual", vbTextCompare) = 0 Then
-                                tmp_connection = False
+                                port_is_real = False
                             End If
                         End If
                         ' Port states 0 to 3 each have their own text. A real port shows "N/A" for
                         ' both 0 and 1. Any other state leaves str_state empty, so an empty status
                         ' row is added.
                         If tmp_port_state = 0 Then
-                            If tmp_connection = True Then
+                            If port_is_real = True Then
                                 str_state = tmp_port_name + " Real N/A"
                             Else
                                 str_state = tmp_port_name + " Virtual Error"
@@ -151,7 +149,7 @@ Public Class MainForm
                         End If
 
                         If tmp_port_state = 1 Then
-                            If tmp_connection = True Then
+                            If port_is_real = True Then
                                 str_state = tmp_port_name + " Real N/A"
                             Else
                                 str_state = tmp_port_name + " Virtual Created"
@@ -159,7 +157,7 @@ Public Class MainForm
                         End If
 
                         If tmp_port_state = 2 Then
-                            If tmp_connection = True Then
+                            If port_is_real = True Then
                                 ' Only state 2 appends the port settings text, giving "<port name>
                                 ' Real <settings>".
                                 str_state = tmp_port_name + " Real " + tmp_port_iossettings_data
@@ -169,7 +167,7 @@ Public Class MainForm
                         End If
 
                         If tmp_port_state = 3 Then
-                            If tmp_connection = True Then
+                            If port_is_real = True Then
                                 str_state = tmp_port_name + " Real Closed"
                             Else
                                 str_state = tmp_port_name + " Virtual Closed"
@@ -314,7 +312,7 @@ Public Class MainForm
     End Function
 
     Private Sub Delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Delete.Click
-        Dim tmpname As Object
+        Dim id As Object
         If TreeView.SelectedNode Is Nothing = False Then
             Dim selectedname As String = TreeView.SelectedNode.Text
             If TreeView.SelectedNode.SelectedImageKey = "connection" Then
@@ -324,10 +322,10 @@ Public Class MainForm
                 ' detail row whose parent is the connection node.
                 selectedname = TreeView.SelectedNode.Parent.Text
             End If
-            tmpname = 0
+            id = 0
             ' An unmatched name does nothing and writes nothing to the log.
-            If ConnectionNameToID(selectedname, tmpname) Then
-                If sec_DeleteConnection(tmpname) = 0 Then
+            If ConnectionNameToID(selectedname, id) Then
+                If sec_DeleteConnection(id) = 0 Then
                     ShowError("sec_DeleteConnection")
                 End If
                 ' The tree is refreshed even when the delete fails, so it shows what the service
@@ -351,7 +349,7 @@ Public Class MainForm
     End Sub
 
     Private Sub Edit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Edit.Click
-        Dim tmpname As Object
+        Dim id As Object
         If TreeView.SelectedNode Is Nothing = False Then
             Dim selectedname As String = TreeView.SelectedNode.Text
             If TreeView.SelectedNode.SelectedImageKey = "connection" Then
@@ -359,12 +357,12 @@ Public Class MainForm
             Else
                 selectedname = TreeView.SelectedNode.Parent.Text
             End If
-            tmpname = 0
-            If ConnectionNameToID(selectedname, tmpname) Then
+            id = 0
+            If ConnectionNameToID(selectedname, id) Then
                 Dim frmEditForm As New EditForm()
                 ' The edit dialog receives the id resolved from the selected name, not the node
                 ' itself.
-                frmEditForm.id = tmpname
+                frmEditForm.id = id
                 Me.DialogResult = frmEditForm.ShowDialog()
                 frmEditForm.Dispose()
 
