@@ -10,7 +10,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
+    Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         If (SPort1.IsOpened = True) Then
             ' The form is left unchanged if Close fails, so the button still reads "Close".
             If (SPort1.Close() <> False) Then
@@ -84,12 +84,12 @@ Public Class Form1
         'read all bytes from the buffer
         Dim i As Integer
         Dim BuffByte As Byte
-        Dim BuffRRead As Long
+        Dim BytesRead As Long
         ' Bytes are read one at a time, up to the count the event reports. A read returning 0 ends
         ' the loop early.
         For i = 1 To e.lCount
-            BuffRRead = SPort1.Read(BuffByte, 1)
-            If (BuffRRead = 0) Then
+            BytesRead = SPort1.Read(BuffByte, 1)
+            If (BytesRead = 0) Then
                 Exit For
             End If
             ' Bytes are still read when echo is disabled, so the receive buffer is drained either
@@ -151,13 +151,13 @@ Public Class Form1
     End Sub
 
     Private Sub TextBox2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
-        Dim ch As Char, n As Integer
+        Dim ch As Char
         Dim byBuffer As Byte
         ch = e.KeyChar
         ' The character is sent as its ANSI code page bytes, one at a time; Chr reads incoming
         ' bytes through the same code page.
         For Each byBuffer In System.Text.Encoding.GetEncoding(System.Globalization.CultureInfo.CurrentCulture.TextInfo.ANSICodePage).GetBytes(ch)
-            n = SPort1.Write(byBuffer, 1)
+            SPort1.Write(byBuffer, 1)
             Log("1 - byte sent")
         Next
     End Sub
