@@ -116,11 +116,11 @@ Partial Public Class FormMain
     End Sub
 
     ''' <summary>
-    ''' Handles the Click event of the btnRun control.
+    ''' Handles the Click event of the btnRunHtml control.
     ''' </summary>
     ''' <param name="sender">The source of the event.</param>
     ''' <param name="e">The <see cref="EventArgs" /> instance containing the event data.</param>
-    Private Sub btnRun_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRunHtml.Click
+    Private Sub btnRunHtml_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnRunHtml.Click
         ' For example, C:\docs\report.xap becomes C:\docs\report.html.
         Process.Start(Path.ChangeExtension(_outputXapPath, ".html"))
     End Sub
