@@ -136,19 +136,19 @@ Friend Class DataServices
     Private Function StripSpecialCharacters(ByVal strContent As String) As String
         ' These characters become spaces so the words around them stay apart, as in "a-b" to "a
         ' b".
-        Dim vToRemove As String() = {vbTab, vbLf, vbCr, "&", "*", "+", _
+        Dim vToSpace As String() = {vbTab, vbLf, vbCr, "&", "*", "+", _
                                     ",", ";", "-", ".", "/", "{", "}", "|", "~", "<", ">", ":", "=", "_"}
         ' These characters are deleted, so "don't" becomes "dont".
-        Dim vToReplace As String() = {"!", _
+        Dim vToRemove As String() = {"!", _
                                     """", "#", "$", "%", "'", "(", ")", "[", _
                                     "]", "?", "@", "©", "^"}
 
         Dim i As Long
-        For i = 0 To UBound(vToRemove)
-            strContent = Replace(strContent, vToRemove(i), " ")
+        For i = 0 To UBound(vToSpace)
+            strContent = Replace(strContent, vToSpace(i), " ")
         Next
-        For i = 0 To UBound(vToReplace)
-            strContent = Replace(strContent, vToReplace(i), "")
+        For i = 0 To UBound(vToRemove)
+            strContent = Replace(strContent, vToRemove(i), "")
         Next
         Return strContent
     End Function
